@@ -120,7 +120,7 @@ Public Class CollectionWave
     ''' <summary>
     ''' Returns the number of items contained by the collection
     ''' </summary>
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IGroup.Count
         Get
             Return mcolData.Count
         End Get
@@ -136,6 +136,12 @@ Public Class CollectionWave
             Return mcolData.Item(Index)
         End Get
 
+    End Property
+
+    Private ReadOnly Property _Item(Index As Integer) As IGroupItem Implements IGroup.Item
+        Get
+            Return Item(Index)
+        End Get
     End Property
 
     ''' <summary>

@@ -130,7 +130,7 @@ Public Class DWGSBank
         End Get
     End Property
 
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IGroup.Count
         Get
             Return miSize
         End Get

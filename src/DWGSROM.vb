@@ -107,7 +107,7 @@ Public Class DWGSROM
     ''' bank is full.
     ''' </summary>
     Public Function Add(wave As WaveAbstract) As Boolean
-        For Each bank In moBanks
+        For Each bank As DWGSBank In moBanks
             Dim i As Integer = bank.NextFreeSlot
             If i > -1 Then
                 bank.SetWave(i, wave)
@@ -132,7 +132,7 @@ Public Class DWGSROM
         mynode.SetAttribute("format", moFormat.Name)
         mynode.SetAttribute("name", msName)
         doc.AppendChild(mynode)
-        For Each bank In moBanks
+        For Each bank As DWGSBank In moBanks
             bank.Save(mynode)
         Next
         doc.Save(Library.WaveROMPath & muGUID.ToString & ".xml")
@@ -141,7 +141,7 @@ Public Class DWGSROM
 
 
     Private Function GetFirstWave() As WaveAbstract
-        For Each bank In moBanks
+        For Each bank As DWGSBank In moBanks
             For iC = 0 To bank.Count - 1
                 If bank(iC) IsNot Nothing Then
                     Return bank(iC).Source

@@ -61,14 +61,14 @@ Public Class GroupItemCollection
 #Region "Collection Functions"
 
 
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IGroup.Count
         Get
             Return mcItems.Count
         End Get
     End Property
 
 
-    Public ReadOnly Property Item(ByVal Index As Integer) As IGroupItem
+    Public ReadOnly Property Item(ByVal Index As Integer) As IGroupItem Implements IGroup.Item
         Get
             ' Collection indexes are 1-based, so Item(1) is the first member; an index outside 1
             ' to Count throws.

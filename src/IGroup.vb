@@ -6,6 +6,12 @@ Inherits IGroupItem, IEnumerable(Of IGroupItem)
 
 	Event GroupItemsChanged(ByVal sender As IGroup, ByVal e As GroupItemChangedEventArgs)
 
+	ReadOnly Property Count As Integer
+	''' <summary>
+	''' One-based, as in the Visual Basic Collections the groups keep.
+	''' </summary>
+	ReadOnly Property Item(ByVal Index As Integer) As IGroupItem
+
 	''' <summary>
 	''' Pairs the affected item with the kind of change; both are fixed at construction.
 	''' </summary>

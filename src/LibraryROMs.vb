@@ -16,16 +16,19 @@ Public Class LibraryROMs
 #Region "Constructors"
     ''' <summary>
     ''' Loads every file in Library.WaveROMPath as XML into a DWGSROM keyed by its GUID string. A
-    ''' file that is not valid XML, or two files with the same GUID, make the constructor throw.
+    ''' file that cannot be read, or a second file with the same GUID, is skipped.
     ''' </summary>
     Public Sub New()
         For Each filePath In System.IO.Directory.GetFiles(Library.WaveROMPath)
-            Dim XML As New Xml.XmlDocument
-            XML.Load(filePath)
-            Dim ROM As New DWGSROM(XML)
-            mcItems.Add(ROM, ROM.GUID.ToString)
-            ' Each ROM's changes are forwarded to listeners of this group through _ItemChanged.
-            AddHandler ROM.ItemChanged, AddressOf _ItemChanged
+            Try
+                Dim XML As New Xml.XmlDocument
+                XML.Load(filePath)
+                Dim ROM As New DWGSROM(XML)
+                mcItems.Add(ROM, ROM.GUID.ToString)
+                ' Each ROM's changes are forwarded to listeners of this group through _ItemChanged.
+                AddHandler ROM.ItemChanged, AddressOf _ItemChanged
+            Catch ex As Exception
+            End Try
         Next
     End Sub
 #End Region
@@ -95,6 +98,10 @@ Public Class LibraryROMs
             RaiseEvent GroupItemsChanged(Me, New IGroup.GroupItemChangedEventArgs(WaveROM, IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemAdded))
         End If
     End Sub
+
+    Public Function Contains(Item As DWGSROM) As Boolean
+        Return Item IsNot Nothing AndAlso mcItems.Contains(Item.GUID.ToString)
+    End Function
 
     ''' <summary>
     ''' Removes the ROM from the group, deletes its XML file, detaches the change handler, and only

@@ -6,6 +6,12 @@ Partial Public Class ToolTipForm
     Inherits Form
 
 
+    ''' <summary>
+    ''' Marks a control whose tooltip key starts at the control itself rather than at the form.
+    ''' </summary>
+    Public Interface IGlobalToolTipControl
+    End Interface
+
     Public ReadOnly Property ToolTip As ToolTip
         Get
             Return mToolTip

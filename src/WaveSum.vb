@@ -79,7 +79,7 @@ Public Class WaveSum
     Default Public ReadOnly Property SourceWaves(Index As Integer) As WaveAbstract
         Get
             If Index >= 0 And Index < mcSourceWaves.Count Then
-                Return mcSourceWaves(Index)
+                Return mcSourceWaves(Index + 1)
             Else
                 Return Nothing
             End If
@@ -105,7 +105,7 @@ Public Class WaveSum
 
         If nHighestSample > 0 Then
             For iSampleIndex As Integer = 0 To Size - 1
-                SetSampleAt(iSampleIndex, Me(iSampleIndex) / nHighestSample)
+                SetSampleAt(iSampleIndex, SampleAt(iSampleIndex) / nHighestSample)
             Next
         End If
     End Sub

@@ -163,7 +163,7 @@ Public Class WaveSumEdit
 		' WaveTransform and added to the sum.
 		e.Cancel = True
 		If e.Item.GUID <> moWave.GUID Then
-			moWave.Add(New WaveTransform(e.Item))
+			moWave.Add(New WaveTransform(DirectCast(e.Item, WaveAbstract)))
 		End If
 	End Sub
 	Private Sub glParts_GroupHeaderClick(ByVal sender As JALVANO.GroupListBox, ByVal e As JALVANO.GroupListBox.GroupHeaderClickEventArgs) Handles glParts.GroupHeaderClick

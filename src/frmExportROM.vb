@@ -30,8 +30,8 @@ Public Class frmExportROM
         lblFiles.Text &= msExportName & ".png"
         ' The first bank and its first wave act as sample text for the font previews, so the ROM
         ' needs at least one of each here.
-        lblBankFontInfo.Text = moWaveROM.Item(0).Name
-        lblWaveFontInfo.Text = moWaveROM.Item(0).Item(0).Name
+        lblBankFontInfo.Text = moWaveROM(0).Name
+        lblWaveFontInfo.Text = moWaveROM(0)(0).Name
         lblBankFontInfo.Font = My.Settings.CheatSheetBankFont
         lblWaveFontInfo.Font = My.Settings.CheatSheetWaveFont
         lblBankFontInfo.ForeColor = My.Settings.CheatSheetBankTextColor
