@@ -68,9 +68,9 @@ Public Class BrowseLabel
             ' In folder mode only an existing directory is accepted; anything else is ignored and
             ' no event is raised.
             If System.IO.Directory.Exists(Value) And Me.IsFolderBrowser Then
-                ' The trailing backslash is added before comparing, so "C:\Music" and "C:\Music\"
+                ' The trailing separator is added before comparing, so "C:\Music" and "C:\Music\"
                 ' count as the same folder and raise the event once.
-                If Not Value.EndsWith("\") Then Value &= "\"
+                If Not Value.EndsWith(IO.Path.DirectorySeparatorChar) Then Value &= IO.Path.DirectorySeparatorChar
                 If Value <> MyBase.Text Then
                     MyBase.Text = Value
                     RaiseEvent SelectedFolderChanged(Me, EventArgs.Empty)

@@ -183,7 +183,7 @@ Public Class DWGSROM
 #Region "Export"
 
     Public Sub Export(Folder As String, BaseName As String)
-        If Not Folder.EndsWith("\") Then Folder &= "\"
+        If Not Folder.EndsWith(IO.Path.DirectorySeparatorChar) Then Folder &= IO.Path.DirectorySeparatorChar
         With Format
             For Each file In .Files
                 ' One file per export definition, named BaseName_Suffix.bin.

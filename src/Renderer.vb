@@ -82,6 +82,8 @@ Public Class NiceScrollLabel
 
   Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
     MyBase.OnPaint(e)
+    ' The first paint can come before Arrange has measured the text.
+    If mTextRect.Width = 0 Then Arrange()
     Dim ForegroundBrush As Brush = CreateForegroundBrush(mTextRect)
     e.Graphics.DrawString(Text, Font, ForegroundBrush, mTextRect)
     ForegroundBrush.Dispose()

@@ -21,8 +21,8 @@ Public Class frmAbout
     ''' text. The second Replace drops one blank line between paragraphs: "a\n\nb" becomes "a\r\nb".
     ''' </summary>
     Private Function ReadFile(Name As String) As String
-        If File.Exists(Path.GetDirectoryName(Application.ExecutablePath) & "\" & Name) Then
-            Return File.ReadAllText(Path.GetDirectoryName(Application.ExecutablePath) & "\" & Name).Replace(vbLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
+        If File.Exists(Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), Name)) Then
+            Return File.ReadAllText(Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), Name)).Replace(vbLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
         Else
             Return "File " & Name & " does not exist."
         End If
