@@ -25,16 +25,16 @@ Public Class Converter
     End Function
 
     ''' <summary>
-    ''' An odd final byte is ignored. Bytes 12h,34h give 1234h when LittleEndian is True and 3412h
+    ''' An odd final byte is ignored. Bytes 12h,34h give 3412h when LittleEndian is True and 1234h
     ''' otherwise.
     ''' </summary>
     Public Shared Function ToUShortArray(Data As Byte(), LittleEndian As Boolean) As UInt16()
         Dim uaReturn((Data.Length \ 2) - 1) As UInt16
         For iCounter As Integer = 0 To uaReturn.GetUpperBound(0)
             If LittleEndian Then
-                uaReturn(iCounter) = (Data((iCounter * 2)) * 256) + Data((iCounter * 2) + 1)
-            Else
                 uaReturn(iCounter) = (Data((iCounter * 2) + 1) * 256) + Data((iCounter * 2))
+            Else
+                uaReturn(iCounter) = (Data((iCounter * 2)) * 256) + Data((iCounter * 2) + 1)
             End If
         Next
 

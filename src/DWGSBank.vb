@@ -167,14 +167,14 @@ Public Class DWGSBank
     End Function
 
     ''' <summary>
-    ''' A slot counts as free only if it is Nothing or holds the shared WaveSample.EMPTY instance
-    ''' itself, compared by reference. Returns -1 when no slot from StartIndex on is free.
+    ''' A slot counts as free if it is Nothing or holds a wave equal to WaveSample.EMPTY (the same
+    ''' GUID, as in a ROM loaded from its file). Returns -1 when no slot from StartIndex on is free.
     ''' </summary>
     Public Function NextFreeSlot(StartIndex As Integer) As Integer
         For i = StartIndex To miSize - 1
             If moWaves(i) Is Nothing Then
                 Return i
-            ElseIf moWaves(i).Source Is WaveSample.EMPTY Then
+            ElseIf moWaves(i).Source.Equals(WaveSample.EMPTY) Then
                 Return i
             End If
         Next
@@ -331,8 +331,8 @@ Public Class DWGSBank
     Public Function Clone() As DWGSBank
         Dim Result As New DWGSBank(msName, miSize, Nothing)
         For n As Integer = 0 To miSize - 1
-            Result.Wave(n).Name = Wave(n).Name
             Result.Wave(n).Source = Wave(n).Source
+            Result.Wave(n).Name = Wave(n).Name
         Next
         Return Result
     End Function

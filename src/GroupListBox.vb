@@ -1029,7 +1029,7 @@ Public Class GroupListBox
         If mtxtEdit.Visible Then
             If AcceptChanges Then
                 moEditItem.Name = mtxtEdit.Text
-                RaiseEvent ItemNameChanged(Me, New ItemNameChangedEventArgs(Me.SelectedItem))
+                RaiseEvent ItemNameChanged(Me, New ItemNameChangedEventArgs(moEditItem))
             End If
 
             mtxtEdit.Visible = False

@@ -119,7 +119,7 @@ Public Class WaveNoise
     End Sub
 
     Public Overrides Function Clone() As WaveAbstract
-        Return Me
+        Return New WaveNoise With {.Flavour = meFlavour, .Seed = miSeed}
     End Function
 
     Public Overrides ReadOnly Property FriendlyTypeName As String

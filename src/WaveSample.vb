@@ -308,7 +308,7 @@ Public Class WaveSample
     End Sub
 
     ''' <summary>
-    ''' Unlike the generated waves, a clone here is a separate instance.
+    ''' Unlike the basic waves, a clone here is a separate instance.
     ''' </summary>
     Public Overrides Function Clone() As WaveAbstract
         Return New WaveSample(Name, Samples, Size)

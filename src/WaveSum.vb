@@ -158,6 +158,8 @@ Public Class WaveSum
 
     Public Overloads Overrides Function Clone() As WaveAbstract
         Dim hReturn As New WaveSum With {.Name = Name}
+        ' The new sum starts with a default part, which the copy must not keep.
+        hReturn.Remove(hReturn(0))
         For Each Wave As WaveAbstract In Me
             hReturn.Add(Wave.Clone)
         Next

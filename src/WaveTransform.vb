@@ -32,8 +32,7 @@ Public Class WaveTransform
     End Sub
     Public Sub New(ByVal SourceWave As WaveAbstract)
         ' A transform of a transform copies its settings and wraps the inner source instead of
-        ' stacking, so Clone yields one transform over the same source. Symmetric is reset rather
-        ' than copied, and Muted keeps its default.
+        ' stacking, so Clone yields one transform over the same source. Muted keeps its default.
         If TypeOf SourceWave Is WaveTransform Then
             Dim oSource = CType(SourceWave, WaveTransform)
             miRepetitions = oSource.Repetitions
@@ -43,7 +42,7 @@ Public Class WaveTransform
             mbRepeat = oSource.Repeat
             msPhase = oSource.Phase
             msDCOffset = oSource.DCOffset
-            mbSymmetric = False
+            mbSymmetric = oSource.Symmetric
             mwSourceWave = oSource.SourceWave
         Else
             mwSourceWave = SourceWave

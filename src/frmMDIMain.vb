@@ -193,6 +193,20 @@ Public Class frmMDIMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Puts the wave, or each wave of the bank, into the first free slot of the active WaveROM.
+    ''' </summary>
+    Private Sub tsiAddTo_Click(sender As Object, e As EventArgs) Handles tsiAddTo.Click
+        Dim fROM As DWGSROM = DirectCast(Me.ActiveMdiChild, frmWaveROM).WaveROM
+        If TypeOf Me.glLibrary.ContextMenuItem Is DWGSBank Then
+            For Each fSlot As DWGSWaveForm In DirectCast(Me.glLibrary.ContextMenuItem, DWGSBank)
+                fROM.Add(fSlot.Source)
+            Next
+        Else
+            fROM.Add(DirectCast(Me.glLibrary.ContextMenuItem, WaveAbstract))
+        End If
+    End Sub
+
     Private Sub tsiRename_Click(sender As Object, e As EventArgs) Handles tsiRename.Click
         Me.glLibrary.StartEdit(Me.glLibrary.ContextMenuItem)
     End Sub
@@ -260,11 +274,11 @@ Public Class frmMDIMain
                 Dim fItemAsInstance As DWGSWaveForm = DirectCast(e.Item, DWGSWaveForm)
                 Dim fSourceWave As WaveAbstract
 
-                ' Only the instance's Source is added to the library, and unlike the wave case it
-                ' is not saved here.
+                ' Only the instance's Source is added to the library, and saved as in the wave case.
                 fSourceWave = fItemAsInstance.Source
                 If Not Library.GetLib.Contains(fSourceWave) Then
                     Library.GetLib.Add(fSourceWave)
+                    fSourceWave.Save()
                 End If
             End If
         End If

@@ -272,7 +272,16 @@ Public Class frmWaveROM
         loWaveForm.Source = WaveSample.EMPTY
     End Sub
     Private Sub tmsAddToLibrary_Click(sender As Object, e As EventArgs) Handles tmsAddToLibrary.Click
-        Library.GetLib.Add(Me.glBanks.ContextMenuItem)
+        ' As a drop on the library: a waveform's source is added and saved, a bank as a copy.
+        If TypeOf Me.glBanks.ContextMenuItem Is DWGSBank Then
+            Dim loBank As DWGSBank = DirectCast(Me.glBanks.ContextMenuItem, DWGSBank).Clone
+            Library.GetLib.Add(loBank)
+            loBank.Save()
+        Else
+            Dim loWave As WaveAbstract = DirectCast(Me.glBanks.ContextMenuItem, DWGSWaveForm).Source
+            Library.GetLib.Add(loWave)
+            loWave.Save()
+        End If
     End Sub
 
     Private Sub tmsSelectWaveform_Click(sender As Object, e As EventArgs) Handles tsmSelectWaveform.Click
