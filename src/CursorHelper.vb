@@ -1,36 +1,7 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
-''' Builds Cursor objects from images through CreateIconIndirect.
+''' Builds Cursor objects from images, written as a cursor file that Cursor reads back.
 ''' </summary>
 Public Class CursorHelper
-    <DllImport("user32.dll")>
-    Private Shared Function CreateIconIndirect(iconInfo As IntPtr) As IntPtr
-    End Function
-
-    <DllImport("user32.dll", CharSet:=CharSet.Auto)>
-    Private Shared Function DestroyIcon(handle As IntPtr) As Boolean
-    End Function
-
-    <DllImport("gdi32.dll")>
-    Private Shared Function DeleteObject(hObject As IntPtr) As Boolean
-    End Function
-
-    ''' <summary>
-    ''' Field order and types mirror the Win32 ICONINFO layout. Sequential keeps that order when
-    ''' marshalled, so the fields must not be reordered.
-    ''' </summary>
-    <StructLayout(LayoutKind.Sequential)>
-    Private Structure IconInfo
-        ''' <summary>
-        ''' False makes the result a cursor, so the hotspot fields are used.
-        ''' </summary>
-        Public fIcon As Boolean
-        Public xHotspot As Integer
-        Public yHotspot As Integer
-        Public hbmMask As IntPtr
-        Public hbmColor As IntPtr
-    End Structure
 
     ''' <summary>Creates a Cursor out of an Image</summary>
     ''' <param name="image">The image we want to transform to a cursor</param>
@@ -53,26 +24,26 @@ Public Class CursorHelper
     ''' <param name="HotSpotX">The X Coordinate of the hotspot of the cursor (Where the click actually occurs)</param>
     ''' <param name="HotSpotY">The Y Coordinate of the hotspot of the cursor (Where the click actually occurs)</param>
     ''' <returns>The created cursor</returns>
-    ''' <see>https://stackoverflow.com/questions/11762755/c-sharp-creating-a-mouse-trail</see>
     Public Shared Function CreateCursor(bmp As Bitmap, HotSpotX As Integer, HotSpotY As Integer) As Cursor
-        Dim tmp As IconInfo = New IconInfo()
-        tmp.xHotspot = HotSpotX
-        tmp.yHotspot = HotSpotY
-        tmp.fIcon = False
-        ' CreateIconIndirect copies the bitmaps, so the GDI handles from GetHbitmap are deleted
-        ' right after the call.
-        tmp.hbmMask = bmp.GetHbitmap()
-        tmp.hbmColor = bmp.GetHbitmap()
-
-        ' Unmanaged memory is needed to pass the structure by pointer to the native call.
-        Dim ptr As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(tmp))
-        Marshal.StructureToPtr(tmp, ptr, True)
-        Dim iconHandle As IntPtr = CreateIconIndirect(ptr)
-        DestroyIcon(ptr)
-        DeleteObject(tmp.hbmMask)
-        DeleteObject(tmp.hbmColor)
-
-        Return New Cursor(iconHandle)
+        ' A cursor file holds one 32-bit image, stored bottom-up with a doubled height, followed
+        ' by its all-clear AND mask of 1 bit a pixel, each row padded to 4 bytes.
+        Dim iMaskRow As Integer = ((bmp.Width + 31) \ 32) * 4
+        Dim iImageSize As Integer = 40 + bmp.Width * bmp.Height * 4 + iMaskRow * bmp.Height
+        Dim oStream As New IO.MemoryStream
+        Dim w As New IO.BinaryWriter(oStream)
+        w.Write(0S) : w.Write(2S) : w.Write(1S)
+        w.Write(CByte(bmp.Width And 255)) : w.Write(CByte(bmp.Height And 255)) : w.Write(CByte(0)) : w.Write(CByte(0))
+        w.Write(CShort(HotSpotX)) : w.Write(CShort(HotSpotY)) : w.Write(iImageSize) : w.Write(22)
+        w.Write(40) : w.Write(bmp.Width) : w.Write(bmp.Height * 2) : w.Write(1S) : w.Write(32S)
+        w.Write(0) : w.Write(0) : w.Write(0) : w.Write(0) : w.Write(0) : w.Write(0)
+        For y As Integer = bmp.Height - 1 To 0 Step -1
+            For x As Integer = 0 To bmp.Width - 1
+                w.Write(bmp.GetPixel(x, y).ToArgb)
+            Next
+        Next
+        w.Write(New Byte(iMaskRow * bmp.Height - 1) {})
+        oStream.Position = 0
+        Return New Cursor(oStream)
     End Function
 
     ''' <summary>Adds an image on the bottom right of a standard cursor</summary>
@@ -90,22 +61,9 @@ Public Class CursorHelper
         g.DrawImageUnscaled(Image, Cursor.Size.Width \ 2, Cursor.Size.Height \ 2)
         Cursor.Draw(g, New Rectangle(0, 0, Cursor.Size.Width, Cursor.Size.Height))
 
-        Dim tmp As IconInfo = New IconInfo()
-        ' The cursor is drawn at the origin, so its own hotspot still applies.
-        tmp.xHotspot = Cursor.HotSpot.X
-        tmp.yHotspot = Cursor.HotSpot.Y
-        tmp.fIcon = False
-        tmp.hbmMask = bmp.GetHbitmap()
-        tmp.hbmColor = bmp.GetHbitmap()
-
-        Dim ptr As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(tmp))
-        Marshal.StructureToPtr(tmp, ptr, True)
-        Dim iconHandle As IntPtr = CreateIconIndirect(ptr)
-        DestroyIcon(ptr)
-        DeleteObject(tmp.hbmMask)
-        DeleteObject(tmp.hbmColor)
         g.Dispose()
-        Return New Cursor(iconHandle)
+        ' The cursor is drawn at the origin, so its own hotspot still applies.
+        Return CreateCursor(bmp, Cursor.HotSpot.X, Cursor.HotSpot.Y)
     End Function
 
     ''' <summary>Adds a bitmap on the bottom right of a standard cursor</summary>
@@ -128,24 +86,9 @@ Public Class CursorHelper
         ' This shift puts the cursor's hotspot on pixel (HotSpotX, HotSpotY) of bmp.
         cursor.Draw(gr, New Rectangle(cWidth + HotSpotX - cursor.HotSpot.X, cHeigth + HotSpotY - cursor.HotSpot.Y, tmp.Width, tmp.Height))
 
-
-        Dim ii As IconInfo = New IconInfo()
-        ii.xHotspot = cWidth + HotSpotX - 1
-        ii.yHotspot = cHeigth + HotSpotY - 1
-        ii.fIcon = False
-        ii.hbmMask = tmp.GetHbitmap()
-        ii.hbmColor = tmp.GetHbitmap()
-
-
-        Dim ptr As IntPtr = Marshal.AllocHGlobal(Marshal.SizeOf(ii))
-        Marshal.StructureToPtr(ii, ptr, True)
-        Dim iconHandle As IntPtr = CreateIconIndirect(ptr)
-        DestroyIcon(ptr)
-        DeleteObject(ii.hbmMask)
-        DeleteObject(ii.hbmColor)
         gr.Dispose()
 
-        Return New Cursor(iconHandle)
+        Return CreateCursor(tmp, cWidth + HotSpotX - 1, cHeigth + HotSpotY - 1)
     End Function
 
 End Class

@@ -605,10 +605,8 @@ Public Class NiceTextBox
     MyBase.OnMouseDown(e)
     If e.Button = Windows.Forms.MouseButtons.Left Then
       mText.Focus()
-      ' Pending messages are processed so the focus change has shown the inner box before
-      ' mouse_event is called.
+      ' Pending messages are processed so the focus change shows the inner box at once.
       Application.DoEvents()
-      Win32APIHelper.mouse_event(2, 0, 0, 0, 0)
     End If
   End Sub
 

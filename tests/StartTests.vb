@@ -13,7 +13,7 @@ Public Class StartTests
                      Assert.True(oMain.pnoRoll.Visible)
                      Assert.Contains(oMain.mnuMain.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Windows")
                  Finally
-                     oMain.Close()
+                     CloseMain(oMain)
                  End Try
              End Sub)
     End Sub

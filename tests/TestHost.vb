@@ -60,6 +60,101 @@ Public Module TestHost
     End Sub
 
     ''' <summary>
+    ''' Calls a control's protected On... method, as Windows Forms does for user input.
+    ''' </summary>
+    Public Sub Raise(Target As Object, MethodName As String, Args As EventArgs)
+        Dim oType As Type = Target.GetType
+        Do
+            For Each oMethod As Reflection.MethodInfo In oType.GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.DeclaredOnly)
+                If oMethod.Name = MethodName AndAlso oMethod.GetParameters.Length = 1 AndAlso oMethod.GetParameters(0).ParameterType.IsInstanceOfType(Args) Then
+                    oMethod.Invoke(Target, {Args})
+                    Return
+                End If
+            Next
+            oType = oType.BaseType
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Right-clicks the item's row, expanding its group first, and opens the list's context menu.
+    ''' </summary>
+    Public Sub OpenContextMenu(List As JALVANO.GroupListBox, Item As JALVANO.IGroupItem)
+        Dim oGroup As JALVANO.IGroup = List.Groups.GroupOf(Item)
+        If oGroup IsNot Nothing Then List(oGroup) = True
+        Dim oRow As Rectangle = List.GetItemRectangle(Item)
+        Raise(List, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, oRow.X + 5, oRow.Y + 5, 0))
+        Raise(List.ContextMenuStrip, "OnOpening", New ComponentModel.CancelEventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' Drops the item on the row of Target (a group or an item), as a drag from elsewhere does.
+    ''' </summary>
+    Public Sub DropOn(List As JALVANO.GroupListBox, Item As JALVANO.IGroupItem, Target As JALVANO.IGroupItem)
+        Dim oGroup As JALVANO.IGroup = List.Groups.GroupOf(Target)
+        If oGroup IsNot Nothing Then List(oGroup) = True
+        Dim oRow As Rectangle = List.GetItemRectangle(Target)
+        Dim oPoint As Point = List.PointToScreen(New Point(oRow.X + 5, oRow.Y + oRow.Height \ 2))
+        Dim oData As New DataObject
+        oData.SetData(Item.GetType.FullName, Item)
+        Raise(List, "OnDragDrop", New DragEventArgs(oData, 0, oPoint.X, oPoint.Y, DragDropEffects.All, DragDropEffects.Copy))
+    End Sub
+
+    ''' <summary>
+    ''' Answers every message box that opens with the given button, until disposed.
+    ''' </summary>
+    Public Function AnswerMessageBoxes(Answer As DialogResult) As IDisposable
+        Return WhenOpen(Of Form)(Sub(oForm) If oForm.GetType.Name = "MessageBoxForm" Then oForm.DialogResult = Answer)
+    End Function
+
+    ''' <summary>
+    ''' Hands every open form of type T to Answer, as a user would answer a dialog, until disposed.
+    ''' </summary>
+    Public Function WhenOpen(Of T As Form)(Answer As Action(Of T)) As IDisposable
+        Dim oTimer As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As T In Application.OpenForms.OfType(Of T).ToArray
+                                        If oForm.Visible Then Answer(oForm)
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Return oTimer
+    End Function
+
+    ''' <summary>
+    ''' Presses, drags and releases the left button on a control, as a user draws with the mouse.
+    ''' </summary>
+    Public Sub Drag(Target As Control, From As Point, [To] As Point)
+        Raise(Target, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, From.X, From.Y, 0))
+        Raise(Target, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, [To].X, [To].Y, 0))
+        Raise(Target, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, [To].X, [To].Y, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Closes the main form, answering No to every save prompt.
+    ''' </summary>
+    Public Sub CloseMain(Main As JALVANO.frmMDIMain)
+        Using AnswerMessageBoxes(DialogResult.No)
+            Main.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a new wave of the given type through File > New Waveform and returns its editor.
+    ''' </summary>
+    Public Function NewWave(Main As JALVANO.frmMDIMain, TypeName As String) As JALVANO.frmWaveEdit
+        Main.tsiNewWaveformMain.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = TypeName).PerformClick()
+        Pump(50)
+        Return WaveEditor(Main)
+    End Function
+
+    ''' <summary>
+    ''' The open wave editor of the main form.
+    ''' </summary>
+    Public Function WaveEditor(Main As JALVANO.frmMDIMain) As JALVANO.frmWaveEdit
+        Return Main.MdiChildren.OfType(Of JALVANO.frmWaveEdit).Last
+    End Function
+
+    ''' <summary>
     ''' Starts the main form as the program does and waits for its start-up tick to fill the
     ''' library panel.
     ''' </summary>
