@@ -1,0 +1,161 @@
+Imports JALVANO
+
+Public Class WaveKindsTests
+    <Fact>
+    Public Sub NoiseFlavourAndSeedChangeTheWave()
+        OnUI(Sub()
+                 Dim oMain As frmMDIMain = StartMain()
+                 Try
+                     Dim oEditor As frmWaveEdit = NewWave(oMain, "Noise")
+                     Dim afBefore As Single() = oEditor.ActiveWave.Samples
+                     oEditor.WaveNoiseProperties.txtSeed.Text = "77"
+                     Dim afSeeded As Single() = oEditor.ActiveWave.Samples
+                     Assert.NotEqual(afBefore, afSeeded)
+                     oEditor.WaveNoiseProperties.cbFlavour.SelectedItem = WaveNoise.NoiseFlavour.Brown
+                     Assert.NotEqual(afSeeded, oEditor.ActiveWave.Samples)
+                     Assert.Equal("Noise (Seed: 77, Flavour: Brown)", oEditor.WaveNameEdit.txtName.Text)
+                     ' The same seed and flavour give the same noise again.
+                     Assert.Equal(oEditor.ActiveWave.Samples, New WaveNoise With {.Seed = 77, .Flavour = WaveNoise.NoiseFlavour.Brown}.Samples)
+                 Finally
+                     CloseMain(oMain)
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EveryTransformationSettingChangesTheWave()
+        OnUI(Sub()
+                 Dim oMain As frmMDIMain = StartMain()
+                 Try
+                     Dim oEditor As frmWaveEdit = NewWave(oMain, "Transformation")
+                     Dim oEdit As WaveTransformEdit = oEditor.WaveTransformEdit
+                     Dim afLast As Single() = oEditor.ActiveWave.Samples
+                     Dim oSquare As WaveAbstract = JALVANO.Library.GetLib.First.Cast(Of WaveAbstract).First(Function(w) w.Name = "Square")
+                     Dim aoChanges As Action() = {
+                         Sub() oEdit.wlSource.SelectedItem = oSquare,
+                         Sub() oEdit.nsRepetitions.Value = 2,
+                         Sub() oEdit.nsLength.Value = 0.5,
+                         Sub() oEdit.nbRepeat.Checked = True,
+                         Sub() oEdit.nsAmplification.Value = 0.5,
+                         Sub() oEdit.nsPhase.Value = 45,
+                         Sub() oEdit.nsCenter.Value = 0.3,
+                         Sub() oEdit.nsDCOffset.Value = 0.1,
+                         Sub() oEdit.nbSymmetric.Checked = True}
+                     For Each oChange As Action In aoChanges
+                         oChange()
+                         Assert.NotEqual(afLast, oEditor.ActiveWave.Samples)
+                         afLast = oEditor.ActiveWave.Samples
+                     Next
+                     Assert.StartsWith("Square (Repeat: 2x", oEditor.ActiveWave.Name)
+                     Assert.EndsWith(", Symmetric)", oEditor.ActiveWave.Name)
+                 Finally
+                     CloseMain(oMain)
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ComplexWaveformPartsAreAddedEditedMutedDroppedAndRemoved()
+        OnUI(Sub()
+                 Dim oMain As frmMDIMain = StartMain()
+                 Try
+                     Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
+                     Dim oSum As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
+                     Dim oParts As GroupListBox = oEditor.WaveSumEdit.glParts
+                     Assert.Equal(1, oSum.Items.Count)
+                     Dim afOnePart As Single() = oSum.Samples
+
+                     ' Drop the library's square wave onto the parts list: it becomes a part.
+                     Dim oSquare As WaveAbstract = JALVANO.Library.GetLib.First.Cast(Of WaveAbstract).First(Function(w) w.Name = "Square")
+                     DropOn(oParts, oSquare, oSum.Items)
+                     Assert.Equal(2, oSum.Items.Count)
+                     Dim oSquarePart As WaveTransform = DirectCast(oSum(1), WaveTransform)
+                     Assert.Same(oSquare, oSquarePart.SourceWave)
+                     Assert.Contains(oSquarePart, oParts.Items.Cast(Of Object))
+                     Dim afTwoParts As Single() = oSum.Samples
+                     Assert.NotEqual(afOnePart, afTwoParts)
+
+                     ' Add a part through the context menu: the part editor opens on it.
+                     OpenContextMenu(oParts, oSum.Items)
+                     oEditor.WaveSumEdit.mnuAdd.PerformClick()
+                     Assert.Equal(3, oSum.Items.Count)
+                     Assert.True(oEditor.WaveSumEdit.WaveTransformEdit.Visible)
+                     Assert.Same(oSum(2), oEditor.WaveSumEdit.WaveTransformEdit.Wave)
+
+                     ' Edit the square part: selecting it shows it as the second wave.
+                     OpenContextMenu(oParts, oSquarePart)
+                     oEditor.WaveSumEdit.mnuEdit.PerformClick()
+                     Assert.Same(oSquarePart, oEditor.WaveFormView.SecondaryWave)
+                     oEditor.WaveSumEdit.WaveTransformEdit.nsAmplification.Value = -1
+                     Assert.NotEqual(afTwoParts, oSum.Samples)
+                     oEditor.WaveSumEdit.nbParts.Checked = True
+
+                     ' Muting the square part's check box leaves it out of the sum.
+                     Dim afWithSquare As Single() = oSum.Samples
+                     Dim oCheck As Rectangle = oParts.GetItemCheckRectangle(oParts.Items.IndexOf(oSquarePart))
+                     Raise(oParts, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, oCheck.X + oCheck.Width \ 2, oCheck.Y + oCheck.Height \ 2, 0))
+                     Assert.True(oSquarePart.Muted)
+                     Assert.NotEqual(afWithSquare, oSum.Samples)
+
+                     OpenContextMenu(oParts, oSquarePart)
+                     oEditor.WaveSumEdit.mnuRemove.PerformClick()
+                     Assert.Equal(2, oSum.Items.Count)
+                     Assert.DoesNotContain(oSquarePart, oParts.Items.Cast(Of Object))
+                 Finally
+                     CloseMain(oMain)
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenameSaveSaveCopySaveAsSampleAndTheSavePromptOnClose()
+        OnUI(Sub()
+                 Dim oMain As frmMDIMain = StartMain()
+                 Try
+                     Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
+                     Dim oSum As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
+                     oEditor.WaveNameEdit.txtName.Text = "Organ"
+                     Assert.Equal("Organ", oSum.Name)
+                     Assert.StartsWith("*Organ", oEditor.Text)
+                     oEditor.WaveEditButtons.nbSave.PerformClick()
+                     Assert.True(JALVANO.Library.GetLib.Contains(oSum))
+                     Assert.False(oEditor.Text.StartsWith("*"), oEditor.Text)
+
+                     ' Save Copy: the editor moves to a saved copy equal to the original.
+                     Dim oSaveAs As SplitButton = oEditor.WaveEditButtons.sbSaveAs
+                     Dim oSaveAsButton As NiceButton = oSaveAs.Controls.OfType(Of NiceButton).First(Function(b) b.Name = "nbItem")
+                     oSaveAs.SelectedItem = oSaveAs.Items.First(Function(i) i.Text = "Save Copy")
+                     oSaveAsButton.PerformClick()
+                     Dim oCopy As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
+                     Assert.NotEqual(oSum.GUID, oCopy.GUID)
+                     Assert.Equal("Organ", oCopy.Name)
+                     Assert.Equal(oSum.Items.Count, oCopy.Items.Count)
+                     Assert.Equal(oSum.Samples, oCopy.Samples)
+                     Assert.True(File.Exists(JALVANO.Library.WaveFormPath & oCopy.GUID.ToString & ".xml"))
+
+                     ' Save as Sample: a sample with the same samples is saved and edited.
+                     oSaveAs.SelectedItem = oSaveAs.Items.First(Function(i) i.Text = "Save as Sample")
+                     oSaveAsButton.PerformClick()
+                     Dim oSample As WaveSample = DirectCast(oEditor.ActiveWave, WaveSample)
+                     Assert.Equal(oCopy.Samples, oSample.Samples)
+                     Assert.True(JALVANO.Library.GetLib.Contains(oSample))
+
+                     ' Closing with changes asks; Cancel keeps the editor, No discards the change.
+                     Dim afChanged As Single() = oSample.Samples
+                     afChanged(0) = 1
+                     oSample.SetSource(afChanged)
+                     Using AnswerMessageBoxes(DialogResult.Cancel)
+                         oEditor.Close()
+                     End Using
+                     Assert.False(oEditor.IsDisposed, "disposed")
+                     Using AnswerMessageBoxes(DialogResult.No)
+                         oEditor.Close()
+                     End Using
+                     Assert.True(oEditor.IsDisposed)
+                     Assert.Equal(oCopy.Samples(0), oSample(0))
+                 Finally
+                     CloseMain(oMain)
+                 End Try
+             End Sub)
+    End Sub
+End Class
