@@ -111,7 +111,7 @@ Public Class BrowseLabel
                 .Description = Me.Description
                 .SelectedPath = MyBase.Text
                 .ShowNewFolderButton = Me.ShowNewFolderButton
-                ' Assigning through SelectedFolder applies the backslash rule and raises the
+                ' Assigning through SelectedFolder applies the trailing separator and raises the
                 ' change event. Cancel leaves the text unchanged.
                 If .ShowDialog(Me) = DialogResult.OK Then Me.SelectedFolder = .SelectedPath
             End With

@@ -121,6 +121,31 @@ Public Module TestHost
     End Function
 
     ''' <summary>
+    ''' Answers the file dialog by typing the path into its file name box and pressing Open.
+    ''' </summary>
+    Public Function AnswerFileDialog(Dialog As FileDialog, FilePath As String) As IDisposable
+        Dim oFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim oName As ComboBox = DirectCast(GetType(FileDialog).GetField("fileNameComboBox", oFlags).GetValue(Dialog), ComboBox)
+        Dim oOpen As Button = DirectCast(GetType(FileDialog).GetField("openSaveButton", oFlags).GetValue(Dialog), Button)
+        Return WhenOpen(Of Form)(Sub(oForm)
+                                     If oOpen.FindForm Is oForm Then
+                                         oName.Text = FilePath
+                                         oOpen.PerformClick()
+                                     End If
+                                 End Sub)
+    End Function
+
+    ''' <summary>
+    ''' Renames an item in place: starts the edit, types the name and presses Enter.
+    ''' </summary>
+    Public Sub RenameInPlace(List As JALVANO.GroupListBox, NewName As String)
+        Dim oBox As TextBox = List.Controls.OfType(Of TextBox).Single
+        Assert.True(oBox.Visible)
+        oBox.Text = NewName
+        Raise(oBox, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Enter))
+    End Sub
+
+    ''' <summary>
     ''' Presses, drags and releases the left button on a control, as a user draws with the mouse.
     ''' </summary>
     Public Sub Drag(Target As Control, From As Point, [To] As Point)
