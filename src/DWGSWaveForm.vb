@@ -72,7 +72,7 @@ Public Class DWGSWaveForm
         Get
             ' Indexes outside 0 to 7 return Nothing instead of throwing.
             If Index < 0 Or Index >= 8 Then Return Nothing
-            Return Waves(Index)
+            Return Waves(Index + 1)
         End Get
     End Property
     Public ReadOnly Property Waves As CollectionWave
