@@ -142,7 +142,7 @@ Public Class frmMDIMain
     End Sub
 
     Private Sub mnuWindows_OnChildItemClick(sender As Object, e As EventArgs)
-        DirectCast(DirectCast(sender, ToolStripMenuItem).Tag, Form).Focus()
+        DirectCast(DirectCast(sender, ToolStripMenuItem).Tag, Form).Activate()
     End Sub
 
     Private Sub cmsLibrary_Opening(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles cmsLibrary.Opening
@@ -369,7 +369,7 @@ Public Class frmMDIMain
                 ' reference.
                 If FAsWaveEdit.ActiveWave.Equals(WaveForm) Then
                     AlreadyEditing = True
-                    FAsWaveEdit.Focus()
+                    FAsWaveEdit.Activate()
                 End If
             End If
         Next
@@ -411,7 +411,7 @@ Public Class frmMDIMain
                 ' editor.
                 If FAsWaveEdit.WaveROM Is WaveROM Then
                     AlreadyEditing = True
-                    FAsWaveEdit.Focus()
+                    FAsWaveEdit.Activate()
                 End If
             End If
         Next
