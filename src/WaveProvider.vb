@@ -19,8 +19,6 @@ Imports System.Threading
     Private mWaveThread As Thread
 
     Public Sub New()
-        ' One channel: Read steps through the wave once per sample, which gives the key's pitch.
-        SetWaveFormat(44100, 1)
         mtmrRelease.Enabled = False
         mtmrRelease.Interval = 50
         msVolume = 0.0F

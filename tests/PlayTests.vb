@@ -12,14 +12,16 @@ Public Class PlayTests
     End Sub
 
     ''' <summary>
-    ''' Counts the rises through zero in one second of what the provider gives the sound output.
+    ''' Counts the rises through zero of the first channel in one second of what the provider gives
+    ''' the sound output.
     ''' </summary>
     Private Shared Function CyclesPerSecond(oProvider As WaveProvider) As Integer
-        Dim afBuffer(oProvider.WaveFormat.SampleRate - 1) As Single
+        Dim iChannels As Integer = oProvider.WaveFormat.Channels
+        Dim afBuffer(oProvider.WaveFormat.SampleRate * iChannels - 1) As Single
         oProvider.Read(afBuffer, 0, afBuffer.Length)
         Dim iRises As Integer = 0
-        For i As Integer = 1 To afBuffer.Length - 1
-            If afBuffer(i - 1) < 0 AndAlso afBuffer(i) >= 0 Then iRises += 1
+        For i As Integer = iChannels To afBuffer.Length - 1 Step iChannels
+            If afBuffer(i - iChannels) < 0 AndAlso afBuffer(i) >= 0 Then iRises += 1
         Next
         Return iRises
     End Function
