@@ -300,10 +300,11 @@ Public Class GroupListBox
                 mcExpanded.Remove(Group.GUID.ToString)
             End If
             mcExpanded.Add(value, Group.GUID.ToString)
-            ' Heights depend on the expanded flag, so they must be re-measured. Both events fire
-            ' even if the value did not change, and they do not say which group changed.
+            ' Heights depend on the expanded flag, so they must be re-measured and redrawn. Both
+            ' events fire even if the value did not change, and they do not say which group changed.
             ClearCache()
             SetContentSize()
+            Invalidate()
             If value Then
                 RaiseEvent GroupExpanded(Me, EventArgs.Empty)
             Else

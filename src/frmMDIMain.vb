@@ -50,7 +50,12 @@ Public Class frmMDIMain
         ' Load has returned and the splash has been shown.
         tmrLoad.Enabled = False
 
-        Process.GetCurrentProcess.PriorityClass = ProcessPriorityClass.RealTime
+        ' Windows quietly gives a lesser priority to a user who may not raise it; Mono throws
+        ' instead, so the start goes on without it, as it does there.
+        Try
+            Process.GetCurrentProcess.PriorityClass = ProcessPriorityClass.RealTime
+        Catch ex As ComponentModel.Win32Exception
+        End Try
 
         'Populate the 'new' ROM menu items
         For Each F As DWGSFormat In DWGSFormat.All
