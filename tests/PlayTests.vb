@@ -28,9 +28,7 @@ Public Class PlayTests
 
     <Fact>
     Public Sub ActiveWaveIsShownAndPlayedAtThePitchOfTheClickedKey()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oSine As WaveAbstract = JALVANO.Library.GetLib.First.Cast(Of WaveAbstract).First(Function(w) w.Name = "Sine")
                      Assert.False(oMain.pnoRoll.Enabled)
                      oMain.glLibrary(oMain.glLibrary.Groups.First) = True
@@ -53,9 +51,6 @@ Public Class PlayTests
                      oEditor.Activate()
                      Pump(50)
                      Assert.Same(oEditor.ActiveWave, oMain.WaveDisplay.Wave)
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 End Class

@@ -155,6 +155,20 @@ Public Module TestHost
     End Sub
 
     ''' <summary>
+    ''' Runs the test on the UI thread with the main form started, and closes it afterwards.
+    ''' </summary>
+    Public Sub WithMain(Test As Action(Of JALVANO.frmMDIMain))
+        OnUI(Sub()
+                 Dim oMain As JALVANO.frmMDIMain = StartMain()
+                 Try
+                     Test(oMain)
+                 Finally
+                     CloseMain(oMain)
+                 End Try
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Closes the main form, answering No to every save prompt.
     ''' </summary>
     Public Sub CloseMain(Main As JALVANO.frmMDIMain)

@@ -3,9 +3,7 @@ Imports JALVANO
 Public Class WaveEditTests
     <Fact>
     Public Sub NewWaveformMenusOpenTheEditorForEachType()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oExpected As New Dictionary(Of String, Type) From {{"Noise", GetType(WaveNoise)}, {"Sample", GetType(WaveSample)}, {"Transformation", GetType(WaveTransform)}, {"Complex Waveform", GetType(WaveSum)}}
                      For Each oMenu As ToolStripMenuItem In {oMain.tsiNewWaveformMain, oMain.tsiNewWaveform}
                          Assert.Equal(oExpected.Keys, oMenu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
@@ -24,17 +22,12 @@ Public Class WaveEditTests
                      ' Each new wave is a wave of its own, not the menu's template.
                      Dim aoWaves As WaveAbstract() = oMain.MdiChildren.OfType(Of frmWaveEdit).Select(Function(f) f.ActiveWave).ToArray
                      Assert.Equal(aoWaves.Length, aoWaves.Select(Function(w) w.GUID).Distinct.Count)
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub SampleEditingDrawsErasesUndoesRedoesZoomsNormalizesAdjustsAndReducesQuality()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Sample")
                      Dim oView As WaveFormEdit = oEditor.WaveFormView
                      Dim oWave As WaveSample = DirectCast(oEditor.ActiveWave, WaveSample)
@@ -86,9 +79,6 @@ Public Class WaveEditTests
                      End Using
                      Assert.Equal(32, oWave.Samples.Distinct.Count)
                      Assert.Equal("Undo Reduce Waveform Quality", oEditor.ToolTip.GetToolTip(oView.btnUndo))
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 End Class

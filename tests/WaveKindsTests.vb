@@ -3,9 +3,7 @@ Imports JALVANO
 Public Class WaveKindsTests
     <Fact>
     Public Sub NoiseFlavourAndSeedChangeTheWave()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Noise")
                      Dim afBefore As Single() = oEditor.ActiveWave.Samples
                      oEditor.WaveNoiseProperties.txtSeed.Text = "77"
@@ -16,17 +14,12 @@ Public Class WaveKindsTests
                      Assert.Equal("Noise (Seed: 77, Flavour: Brown)", oEditor.WaveNameEdit.txtName.Text)
                      ' The same seed and flavour give the same noise again.
                      Assert.Equal(oEditor.ActiveWave.Samples, New WaveNoise With {.Seed = 77, .Flavour = WaveNoise.NoiseFlavour.Brown}.Samples)
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub EveryTransformationSettingChangesTheWave()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Transformation")
                      Dim oEdit As WaveTransformEdit = oEditor.WaveTransformEdit
                      Dim afLast As Single() = oEditor.ActiveWave.Samples
@@ -48,17 +41,12 @@ Public Class WaveKindsTests
                      Next
                      Assert.StartsWith("Square (Repeat: 2x", oEditor.ActiveWave.Name)
                      Assert.EndsWith(", Symmetric)", oEditor.ActiveWave.Name)
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub ComplexWaveformPartsAreAddedEditedMutedDroppedAndRemoved()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
                      Dim oSum As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
                      Dim oParts As GroupListBox = oEditor.WaveSumEdit.glParts
@@ -101,17 +89,12 @@ Public Class WaveKindsTests
                      oEditor.WaveSumEdit.mnuRemove.PerformClick()
                      Assert.Equal(2, oSum.Items.Count)
                      Assert.DoesNotContain(oSquarePart, oParts.Items.Cast(Of Object))
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 
     <Fact>
     Public Sub RenameSaveSaveCopySaveAsSampleAndTheSavePromptOnClose()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
                      Dim oSum As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
                      oEditor.WaveNameEdit.txtName.Text = "Organ"
@@ -153,9 +136,6 @@ Public Class WaveKindsTests
                      End Using
                      Assert.True(oEditor.IsDisposed)
                      Assert.Equal(oCopy.Samples(0), oSample(0))
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 End Class

@@ -3,9 +3,7 @@ Imports JALVANO
 Public Class WindowTests
     <Fact>
     Public Sub WindowsMenuListsTheOpenWindowsFocusesThemAndArrangesThem()
-        OnUI(Sub()
-                 Dim oMain As frmMDIMain = StartMain()
-                 Try
+        WithMain(Sub(oMain)
                      Dim oFirst As frmWaveEdit = NewWave(oMain, "Noise")
                      Dim oSecond As frmWaveEdit = NewWave(oMain, "Sample")
                      oMain.mnuWindows.ShowDropDown()
@@ -27,10 +25,7 @@ Public Class WindowTests
                      oFirst.WindowState = FormWindowState.Minimized
                      oMain.tsiArrangeIcons.PerformClick()
                      Assert.Equal(FormWindowState.Minimized, oFirst.WindowState)
-                 Finally
-                     CloseMain(oMain)
-                 End Try
-             End Sub)
+                 End Sub)
     End Sub
 
     <Fact>
