@@ -146,6 +146,7 @@ Public Class WaveROMTests
                      Dim oEditor As frmWaveROM = NewROM(oMain, "DW6000")
                      Dim oBank As DWGSBank = oEditor.WaveROM(0)
                      oBank.SetWave(2, oWave)
+                     oBank(2).Name = "Slot Name"
                      OpenContextMenu(oEditor.glBanks, oBank(2))
                      Assert.True(oEditor.tmsAddToLibrary.Enabled)
                      oEditor.tmsAddToLibrary.PerformClick()
@@ -170,7 +171,7 @@ Public Class WaveROMTests
                  Assert.True(oLibrary.Contains(oWave))
                  Assert.True(oLibrary.Contains(oLibrary.First(Function(c) c.ContentType Is GetType(WaveSample)).Cast(Of WaveAbstract).First(Function(w) w.Name = "Dropped")))
                  Dim oBankAgain As DWGSBank = oLibrary.WaveBanks.Cast(Of DWGSBank).First(Function(b) b.GUID = oBankCopy.GUID)
-                 Assert.Equal("From ROM", oBankAgain(2).Name)
+                 Assert.Equal("Slot Name", oBankAgain(2).Name)
                  Assert.Equal(oWave.Samples, oBankAgain(2).Source.Samples)
                  Assert.Equal(2, oLibrary.WaveBanks.Count)
              End Sub)
