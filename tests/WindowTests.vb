@@ -70,14 +70,18 @@ Public Class WindowTests
                  Dim sShown As String = Nothing
                  Dim sCopied As String = Nothing
                  Dim oArgs As New ApplicationServices.UnhandledExceptionEventArgs(True, oError)
+                 Dim oApplication As New JALVANO.My.MyApplication
                  Using WhenOpen(Of frmException)(Sub(oDialog)
                                                      sShown = oDialog.txtException.Text
                                                      oDialog.btnCopy.PerformClick()
                                                      sCopied = Clipboard.GetText
                                                      oDialog.btnCloseApplication.PerformClick()
                                                  End Sub)
-                     Raise(New JALVANO.My.MyApplication, "OnUnhandledException", oArgs)
+                     Raise(oApplication, "OnUnhandledException", oArgs)
                  End Using
+                 ' The application's handler also catches this thread's errors; later tests must not.
+                 GetType(ApplicationServices.WindowsFormsApplicationBase).GetEvent("UnhandledException").RemoveEventHandler(oApplication,
+                     [Delegate].CreateDelegate(GetType(ApplicationServices.UnhandledExceptionEventHandler), oApplication, "MyApplication_UnhandledException"))
                  Assert.StartsWith("Wave went wrong" & vbCrLf, sShown)
                  Assert.Contains("at JALVANO.Tests.WindowTests", sShown)
                  Assert.Equal(sShown, sCopied)
