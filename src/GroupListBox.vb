@@ -319,12 +319,7 @@ Public Class GroupListBox
     ''' </summary>
     Public ReadOnly Property ItemGroup(ByVal Item As IGroupItem) As IGroup
         Get
-            For Each Group As IGroup In mcGroups
-                If Group.Contains(Item) Then
-                    Return Group
-                End If
-            Next
-            Return Nothing
+            Return mcGroups.GroupOf(Item)
         End Get
     End Property
 
