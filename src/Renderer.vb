@@ -456,6 +456,14 @@ Public Class NiceTextBox
   ''' Hidden unless the control is being edited; otherwise OnPaint draws the text itself.
   ''' </summary>
   Private WithEvents mText As TextBox
+  ''' <summary>
+  ''' True from the focus that shows the inner box until the box has taken the focus.
+  ''' </summary>
+  Private mbShowing As Boolean
+  ''' <summary>
+  ''' True while a change typed into the inner box is passed on.
+  ''' </summary>
+  Private mbTextChanging As Boolean
 
 #End Region
 
@@ -470,7 +478,13 @@ Public Class NiceTextBox
     Set(value As String)
       MyBase.Text = value
       If value <> mText.Text Then
-        mText.Text = value
+        If mbTextChanging Then
+          ' Written while the inner box reports a change of its own, the box would report that
+          ' change again, so the value is written back once the box is done.
+          BeginInvoke(New MethodInvoker(AddressOf SyncText))
+        Else
+          mText.Text = value
+        End If
       End If
       Refresh()
     End Set
@@ -572,14 +586,25 @@ Public Class NiceTextBox
 
   Private Sub OnFocus()
     ' Focus arriving here while the inner box is already showing, but not focused, is passed on to
-    ' the previous control in tab order instead of back into the box.
-    If mText.Visible And Not mText.Focused Then
+    ' the previous control in tab order instead of back into the box. Focus that arrives again
+    ' while the box is being shown belongs to the same change: the box takes the focus once that
+    ' change is done.
+    If mbShowing Then
+      Return
+    ElseIf mText.Visible And Not mText.Focused Then
       Parent.SelectNextControl(Me, False, True, True, True)
     Else
+      mbShowing = True
       mText.Visible = True
-      mText.Focus()
+      BeginInvoke(New MethodInvoker(AddressOf FocusText))
       Refresh()
     End If
+  End Sub
+
+  Private Sub FocusText()
+    ' mText is Nothing once the form has closed in the meantime.
+    If mText IsNot Nothing Then mText.Focus()
+    mbShowing = False
   End Sub
 
   Protected Overrides Sub OnGotFocus(e As EventArgs)
@@ -594,10 +619,7 @@ Public Class NiceTextBox
 
   Protected Overrides Sub OnLeave(e As System.EventArgs)
     MyBase.OnLeave(e)
-    ' The inner box stays visible until all mouse buttons are released.
-    While MouseButtons <> Windows.Forms.MouseButtons.None
-      Application.DoEvents()
-    End While
+    mbShowing = False
     mText.Visible = False
   End Sub
 
@@ -631,12 +653,24 @@ Public Class NiceTextBox
     MyBase.DestroyHandle()
   End Sub
 
+  Private Sub mText_KeyPress(sender As Object, e As KeyPressEventArgs) Handles mText.KeyPress
+    ' Keys typed into the inner box are passed on as this control's KeyPress, so its handlers can
+    ' drop them.
+    OnKeyPress(e)
+  End Sub
+
   Private Sub mText_TextChanged(sender As System.Object, e As System.EventArgs) Handles mText.TextChanged
     ' Only a real change from typing is passed on as TextChanged.
     If Text <> mText.Text Then
+      mbTextChanging = True
       Text = mText.Text
       MyBase.OnTextChanged(e)
+      mbTextChanging = False
     End If
+  End Sub
+
+  Private Sub SyncText()
+    If mText IsNot Nothing AndAlso mText.Text <> Text Then mText.Text = Text
   End Sub
 
 
