@@ -115,9 +115,9 @@ Public MustInherit Class WaveFormToolAbstract
 
             Dim afData() As Single = moWave.Samples
             For lFixed As Integer = giStart To giEnd
-                ' Reads the edit wave by relative position 0..1, so the column-sized copy maps
-                ' onto any wave length.
-                Dim sample As Single = moEditWave(CSng(lFixed / (moWave.Size - 1)))
+                ' Reads the edit wave at the column that shows this sample, as a relative position
+                ' of the column-sized copy, so the last sample reads the last column.
+                Dim sample As Single = moEditWave(CSng(lFixed / (moWave.Size - 1) * (mpDisplay.WaveWidth - 1) / mpDisplay.WaveWidth))
                 If sample < -1 Then
                     sample = -1
                 ElseIf sample > 1 Then
@@ -208,7 +208,7 @@ Public MustInherit Class WaveFormToolAbstract
                 mpDisplay.SelectionEnd = miMaxEditX
             End If
 
-            ToolAddPoint(e.Location)
+            ToolAddPoint(New Point(EditX, e.Y))
 
             ' Stored after ToolAddPoint so the tool still sees the previous column when
             ' filling gaps.

@@ -35,7 +35,7 @@ Public Class frmWaveEdit
             moWave = value
             mbChanged = False
             SetFormText()
-            Me.Icon = System.Drawing.Icon.FromHandle(WaveInfo.WaveFormIcon(moWave).GetHicon())
+            If value IsNot Nothing Then Me.Icon = System.Drawing.Icon.FromHandle(WaveInfo.WaveFormIcon(moWave).GetHicon())
 
             ' With no wave every panel is detached and hidden.
             If value Is Nothing Then
@@ -44,6 +44,7 @@ Public Class frmWaveEdit
                         Dim wavectl As IWaveEditControl = ctl
 
                         wavectl.Wave = Nothing
+                        If wavectl.CanHaveSecondaryWave Then wavectl.SecondaryWave = Nothing
                         ctl.Visible = False
                     End If
                 Next
@@ -215,6 +216,8 @@ Public Class frmWaveEdit
                     moWave.Reset()
             End Select
         End If
+        ' A closed editor and its panels stop following the wave, which lives on in the library.
+        If Not e.Cancel Then Wave = Nothing
 
     End Sub
 
