@@ -275,7 +275,7 @@ Public Class NiceListBox
         MyBase.New(ControlType.Control, True)
 
         mItems = New CallbackList(Of Object)
-        mCheckedItems = New CallbackList(Of Object)
+        mCheckedItems = New CallbackList(Of Object)(True)
         mLockedItems = New CallbackList(Of Object)
 
         mDrawMode = Windows.Forms.DrawMode.Normal

@@ -119,7 +119,7 @@ Implements IGroupItem
             End While
 
             Dim r As Single = Position * miSize
-            Dim iR As Integer = r
+            Dim iR As Integer = Int(r)
             Dim fA As Single = Me.SampleAt(iR)
             Dim fB As Single = Me.SampleAt(iR + 1) - fA
 

@@ -235,8 +235,8 @@ Public Class WaveTransform
                 ' Are there repeats? (either clean-cut at the end, optionally with DC Offset for negative phase shifts or Zero-points)
                 If mbRepeat Then
                     ' Reads samples already written below iLengthSamples, repeating the first
-                    ' segment to the end.
-                    sTmpSample = Me(CInt(dx Mod iLengthSamples))
+                    ' segment to the end. Their DC offset is removed, since it is added below.
+                    sTmpSample = Me(CInt(dx Mod iLengthSamples)) - msDCOffset
                 Else
                     sTmpSample = 0.0F
                 End If
