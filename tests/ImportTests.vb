@@ -57,8 +57,13 @@ Public Class ImportTests
                      Assert.Equal(16, oGroup.Count)
                      Assert.Equal(Converter.AsFloat(RomDump(2048 + 3)), oGroup(2)(3))
 
+                     ' Select All counts a wave that was checked already once, and unchecking it
+                     ' afterwards leaves it out.
+                     oImport.glSamples.CheckedItems.Add(oGroup(1))
                      oImport.btnSelectAll.PerformClick()
                      Assert.Equal("Import (16 of 16)", oImport.btnImport.Text)
+                     oImport.glSamples.CheckedItems.Remove(oGroup(1))
+                     Assert.Equal("Import (15 of 16)", oImport.btnImport.Text)
                      oImport.btnSelectNone.PerformClick()
                      Assert.False(oImport.btnImport.Enabled)
 
@@ -108,6 +113,23 @@ Public Class ImportTests
         Assert.Equal("tone", oWave.Name)
         Assert.Equal(0.5F, oWave.Samples.Max, 2)
         Assert.Equal(0.0F, oWave(0), 3)
+    End Sub
+
+    <Fact>
+    Public Sub StretchedImportsStayBetweenTheSamplesTheyAreReadFrom()
+        ' A 256-byte ramp read as one 8-bit wave is stretched to the wave's length.
+        Dim abRamp(255) As Byte
+        For i As Integer = 0 To 255
+            abRamp(i) = CByte(i)
+        Next
+        Dim oFormat As ImportFormat = ImportFormat.All.First(Function(f) f.Name = "Generic 8 Bit")
+        Assert.True(oFormat.Read(TempFile("ramp.bin", abRamp), 256))
+        Dim oRamp As WaveAbstract = oFormat.Waveforms(1)
+        Assert.True(oRamp.Size > 256)
+        Assert.InRange(oRamp.Samples.Min, -1.0F, 1.0F)
+        Assert.InRange(oRamp.Samples.Max, -1.0F, 1.0F)
+        ' A position between two samples lies between their values.
+        Assert.Equal((Converter.AsFloat(100) + Converter.AsFloat(101)) / 2, oRamp(100.5F / 256), 4)
     End Sub
 
     <Fact>

@@ -146,6 +146,24 @@ Public Module TestHost
     End Sub
 
     ''' <summary>
+    ''' Clicks into the text box, then types the text key by key into the control that has the focus
+    ''' then, over what it holds.
+    ''' </summary>
+    Public Sub TypeInto(Box As JALVANO.NiceTextBox, Text As String)
+        Raise(Box, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Pump(50)
+        Dim oInner As TextBox = Box.Controls.OfType(Of TextBox).Single
+        Assert.True(oInner.Focused, "the text box has no focus")
+        oInner.SelectAll()
+        For Each cKey As Char In Text
+            Dim oPress As New KeyPressEventArgs(cKey)
+            Raise(oInner, "OnKeyPress", oPress)
+            If Not oPress.Handled Then oInner.SelectedText = cKey
+            Application.DoEvents()
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Presses, drags and releases the left button on a control, as a user draws with the mouse.
     ''' </summary>
     Public Sub Drag(Target As Control, From As Point, [To] As Point)

@@ -46,6 +46,22 @@ Public Class WaveEditTests
                      Drag(oPicture, New Point(10, iMiddle), New Point(60, iMiddle))
                      Assert.True(oWave.Samples.Max < afDrawn.Max)
 
+                     ' A stroke to the last column draws the last samples at the stroke's height.
+                     oView.rbDraw.Checked = True
+                     Dim iQuarter As Integer = iMiddle \ 2
+                     Dim iLast As Integer = oView.WaveDisplay.WaveWidth - 1
+                     Drag(oPicture, New Point(iLast - 40, iQuarter), New Point(iLast, iQuarter))
+                     Assert.Equal(oWave(oWave.Size - 20), oWave(oWave.Size - 1))
+                     Assert.InRange(oWave(oWave.Size - 1), 0.4F, 0.6F)
+                     ' A stroke that runs past the right edge stops there, and is drawn without an error.
+                     Raise(oPicture, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, iLast - 40, iQuarter, 0))
+                     Raise(oPicture, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, iLast + 5, iQuarter, 0))
+                     Pump(100)
+                     Raise(oPicture, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, iLast + 5, iQuarter, 0))
+                     Assert.Equal(oWave(oWave.Size - 20), oWave(oWave.Size - 1))
+                     oView.btnUndo.PerformClick()
+                     oView.btnUndo.PerformClick()
+
                      oView.btnUndo.PerformClick()
                      Assert.Equal(afDrawn, oWave.Samples)
                      Assert.True(oView.btnRedo.Enabled)

@@ -6,8 +6,17 @@ Public Class WaveKindsTests
         WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Noise")
                      Dim afBefore As Single() = oEditor.ActiveWave.Samples
-                     oEditor.WaveNoiseProperties.txtSeed.Text = "77"
+                     ' A letter typed into the seed is dropped, and pasted text keeps only its digits.
+                     TypeInto(oEditor.WaveNoiseProperties.txtSeed, "4x2")
+                     Assert.Equal(42, DirectCast(oEditor.ActiveWave, WaveNoise).Seed)
                      Dim afSeeded As Single() = oEditor.ActiveWave.Samples
+                     Dim oSeedBox As TextBox = oEditor.WaveNoiseProperties.txtSeed.Controls.OfType(Of TextBox).Single
+                     oSeedBox.SelectAll()
+                     oSeedBox.SelectedText = "5a"
+                     Pump(50)
+                     Assert.Equal(5, DirectCast(oEditor.ActiveWave, WaveNoise).Seed)
+                     Assert.Equal("5", oSeedBox.Text)
+                     TypeInto(oEditor.WaveNoiseProperties.txtSeed, "77")
                      Assert.NotEqual(afBefore, afSeeded)
                      oEditor.WaveNoiseProperties.cbFlavour.SelectedItem = WaveNoise.NoiseFlavour.Brown
                      Assert.NotEqual(afSeeded, oEditor.ActiveWave.Samples)
@@ -45,6 +54,16 @@ Public Class WaveKindsTests
     End Sub
 
     <Fact>
+    Public Sub RepeatCopiesTheFirstSegmentWithItsDCOffsetOnce()
+        Dim oTransform As New WaveTransform With {.Length = 0.5, .DCOffset = 0.1, .Repeat = True}
+        Dim iHalf As Integer = oTransform.Size \ 2
+        For i As Integer = 0 To iHalf - 1
+            Assert.Equal(oTransform(i), oTransform(iHalf + i), 5)
+        Next
+        Assert.Equal(1.1F, oTransform.Samples.Max, 2)
+    End Sub
+
+    <Fact>
     Public Sub ComplexWaveformPartsAreAddedEditedMutedDroppedAndRemoved()
         WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
@@ -67,8 +86,11 @@ Public Class WaveKindsTests
                      OpenContextMenu(oParts, oSum.Items)
                      oEditor.WaveSumEdit.mnuAdd.PerformClick()
                      Assert.Equal(3, oSum.Items.Count)
-                     Assert.True(oEditor.WaveSumEdit.WaveTransformEdit.Visible)
-                     Assert.Same(oSum(2), oEditor.WaveSumEdit.WaveTransformEdit.Wave)
+                     Dim oPartEdit As WaveTransformEdit = oEditor.WaveSumEdit.WaveTransformEdit
+                     Assert.True(oPartEdit.Visible)
+                     Assert.Same(oSum(2), oPartEdit.Wave)
+                     ' The part editor's window lies inside the sum editor, where it is shown.
+                     Assert.Equal(oEditor.WaveSumEdit.PointToScreen(oPartEdit.Location), oPartEdit.PointToScreen(Point.Empty))
 
                      ' Edit the square part: selecting it shows it as the second wave.
                      OpenContextMenu(oParts, oSquarePart)
@@ -97,7 +119,7 @@ Public Class WaveKindsTests
         WithMain(Sub(oMain)
                      Dim oEditor As frmWaveEdit = NewWave(oMain, "Complex Waveform")
                      Dim oSum As WaveSum = DirectCast(oEditor.ActiveWave, WaveSum)
-                     oEditor.WaveNameEdit.txtName.Text = "Organ"
+                     TypeInto(oEditor.WaveNameEdit.txtName, "Organ")
                      Assert.Equal("Organ", oSum.Name)
                      Assert.StartsWith("*Organ", oEditor.Text)
                      oEditor.WaveEditButtons.nbSave.PerformClick()
@@ -136,6 +158,12 @@ Public Class WaveKindsTests
                      End Using
                      Assert.True(oEditor.IsDisposed)
                      Assert.Equal(oCopy.Samples(0), oSample(0))
+
+                     ' The closed editor no longer follows the wave, so renaming it in the library works.
+                     OpenContextMenu(oMain.glLibrary, oSample)
+                     oMain.tsiRename.PerformClick()
+                     RenameInPlace(oMain.glLibrary, "Renamed")
+                     Assert.Equal("Renamed", oSample.Name)
                  End Sub)
     End Sub
 End Class

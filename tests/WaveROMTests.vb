@@ -65,7 +65,7 @@ Public Class WaveROMTests
                      Assert.Same(oHeavy, oUpper(3).Smoothing)
                      Assert.Same(oNone, oLower(0).Smoothing)
 
-                     oEditor.txtWaveROMName.Text = "Pads"
+                     TypeInto(oEditor.txtWaveROMName, "Pads")
                      oEditor.btnSave.PerformClick()
                      Assert.Equal("Pads", oROM.Name)
                      Assert.False(oEditor.btnSave.Enabled)
