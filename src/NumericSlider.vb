@@ -349,7 +349,9 @@ Partial Public Class NumericSlider : Inherits UserControl
 
         ' During a left-button drag the pressed look is kept instead of recomputing hover.
         If MouseButtons <> Windows.Forms.MouseButtons.Left Then
-            If mrctSlider.Contains(PointToClient(MousePosition)) Then
+            ' Without a window the control is not under the mouse, and reading the position would
+            ' create the window too early, as in SetTextBoxWidth.
+            If IsHandleCreated AndAlso mrctSlider.Contains(PointToClient(MousePosition)) Then
                 SetState(NiceControl.ControlState.MouseOver)
             Else
                 SetState(NiceControl.ControlState.Normal)
@@ -486,9 +488,11 @@ Partial Public Class NumericSlider : Inherits UserControl
     Private Sub SetTextBoxWidth()
         Dim gTemp As Graphics
 
-        gTemp = Graphics.FromHwnd(Handle)
+        ' Measured on a bitmap rather than on the window, whose handle this would create before the
+        ' control has a parent: under Mono such a window stays outside its parent.
+        gTemp = Graphics.FromImage(New Bitmap(1, 1))
         ' The text box is sized to the wider of the two bound strings plus one pixel, so any value
-        ' in range fits. Reading Handle creates the window handle if it does not exist yet.
+        ' in range fits.
         Dim minWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MaxValue), Font).Width)
         Dim maxWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MinValue), Font).Width)
 

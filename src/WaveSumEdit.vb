@@ -82,9 +82,6 @@ Public Class WaveSumEdit
 	Public Sub New()
 		MyBase.New()
 		InitializeComponent()
-		' The part editor's window can be created before the form shows it, when its controls get
-		' their tooltips. Under Mono such a window stays outside a parent that has no window yet.
-		CreateHandle()
 		' Running the setter with Nothing puts the view in its parts state with Part Transform
 		' disabled.
 		Me.Wave = Nothing
