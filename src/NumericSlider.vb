@@ -485,12 +485,16 @@ Partial Public Class NumericSlider : Inherits UserControl
         Return s
     End Function
 
+    ''' <summary>
+    ''' Text is measured on this bitmap rather than on the window, whose handle that would create
+    ''' before the control has a parent: under Mono such a window stays outside its parent.
+    ''' </summary>
+    Private Shared ReadOnly moMeasureBitmap As New Bitmap(1, 1)
+
     Private Sub SetTextBoxWidth()
         Dim gTemp As Graphics
 
-        ' Measured on a bitmap rather than on the window, whose handle this would create before the
-        ' control has a parent: under Mono such a window stays outside its parent.
-        gTemp = Graphics.FromImage(New Bitmap(1, 1))
+        gTemp = Graphics.FromImage(moMeasureBitmap)
         ' The text box is sized to the wider of the two bound strings plus one pixel, so any value
         ' in range fits.
         Dim minWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MaxValue), Font).Width)
