@@ -16,6 +16,10 @@ Public Class PlayTests
     ''' the sound output.
     ''' </summary>
     Private Shared Function CyclesPerSecond(oProvider As WaveProvider) As Integer
+        ' The sound output pulls from the provider on its own thread; stop it, so that only this
+        ' read moves the play position.
+        oProvider.Halt()
+        Threading.Thread.Sleep(300)
         Dim iChannels As Integer = oProvider.WaveFormat.Channels
         Dim afBuffer(oProvider.WaveFormat.SampleRate * iChannels - 1) As Single
         oProvider.Read(afBuffer, 0, afBuffer.Length)
