@@ -245,46 +245,51 @@ Public Class frmMDIMain
 
     Private Sub glLibrary_DropItem(sender As GroupListBox, e As GroupListBox.DropItemEventArgs) Handles glLibrary.DropItem
         ' Only drops from outside the list add items. Internal moves change nothing here.
-        If Not e.Internal Then
-            If TypeOf e.Item Is WaveAbstract Then
+        If Not e.Internal Then AddToLibrary(e.Item)
+    End Sub
 
-                Dim fItemAsWave As WaveAbstract = DirectCast(e.Item, WaveAbstract)
-                Dim fSourceWave As WaveAbstract
+    ''' <summary>
+    ''' Adds and saves an item dropped on the library, or added to it from a WaveROM editor.
+    ''' </summary>
+    Friend Sub AddToLibrary(Item As IGroupItem)
+        If TypeOf Item Is WaveAbstract Then
 
-                ' A wave already in the library is neither added nor saved again.
-                If Not Library.GetLib.Contains(fItemAsWave) Then
-                    Library.GetLib.Add(fItemAsWave)
-                    fItemAsWave.Save()
+            Dim fItemAsWave As WaveAbstract = DirectCast(Item, WaveAbstract)
+            Dim fSourceWave As WaveAbstract
 
-                    ' A transform is kept together with its source wave, so the source is added
-                    ' and saved too if missing.
-                    If TypeOf fItemAsWave Is WaveTransform Then
-                        fSourceWave = DirectCast(fItemAsWave, WaveTransform).SourceWave
-                        If Not Library.GetLib.Contains(fSourceWave) Then
-                            Library.GetLib.Add(fSourceWave)
-                            fSourceWave.Save()
-                        End If
+            ' A wave already in the library is neither added nor saved again.
+            If Not Library.GetLib.Contains(fItemAsWave) Then
+                Library.GetLib.Add(fItemAsWave)
+                fItemAsWave.Save()
 
+                ' A transform is kept together with its source wave, so the source is added
+                ' and saved too if missing.
+                If TypeOf fItemAsWave Is WaveTransform Then
+                    fSourceWave = DirectCast(fItemAsWave, WaveTransform).SourceWave
+                    If Not Library.GetLib.Contains(fSourceWave) Then
+                        Library.GetLib.Add(fSourceWave)
+                        fSourceWave.Save()
                     End If
 
                 End If
-            ElseIf TypeOf e.Item Is DWGSBank Then
-                ' The library gets the result of Clone rather than the dropped object. Banks have
-                ' no duplicate check, so every drop adds an entry.
-                Dim fItemAsBank As DWGSBank = DirectCast(e.Item, DWGSBank).Clone
 
-                Library.GetLib.WaveBanks.Add(fItemAsBank)
-                fItemAsBank.Save()
-            ElseIf TypeOf e.Item Is DWGSWaveForm Then
-                Dim fItemAsInstance As DWGSWaveForm = DirectCast(e.Item, DWGSWaveForm)
-                Dim fSourceWave As WaveAbstract
+            End If
+        ElseIf TypeOf Item Is DWGSBank Then
+            ' The library gets the result of Clone rather than the dropped object. Banks have
+            ' no duplicate check, so every drop adds an entry.
+            Dim fItemAsBank As DWGSBank = DirectCast(Item, DWGSBank).Clone
 
-                ' Only the instance's Source is added to the library, and saved as in the wave case.
-                fSourceWave = fItemAsInstance.Source
-                If Not Library.GetLib.Contains(fSourceWave) Then
-                    Library.GetLib.Add(fSourceWave)
-                    fSourceWave.Save()
-                End If
+            Library.GetLib.WaveBanks.Add(fItemAsBank)
+            fItemAsBank.Save()
+        ElseIf TypeOf Item Is DWGSWaveForm Then
+            Dim fItemAsInstance As DWGSWaveForm = DirectCast(Item, DWGSWaveForm)
+            Dim fSourceWave As WaveAbstract
+
+            ' Only the instance's Source is added to the library, and saved as in the wave case.
+            fSourceWave = fItemAsInstance.Source
+            If Not Library.GetLib.Contains(fSourceWave) Then
+                Library.GetLib.Add(fSourceWave)
+                fSourceWave.Save()
             End If
         End If
     End Sub

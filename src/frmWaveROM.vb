@@ -273,15 +273,7 @@ Public Class frmWaveROM
     End Sub
     Private Sub tmsAddToLibrary_Click(sender As Object, e As EventArgs) Handles tmsAddToLibrary.Click
         ' As a drop on the library: a waveform's source is added and saved, a bank as a copy.
-        If TypeOf Me.glBanks.ContextMenuItem Is DWGSBank Then
-            Dim loBank As DWGSBank = DirectCast(Me.glBanks.ContextMenuItem, DWGSBank).Clone
-            Library.GetLib.Add(loBank)
-            loBank.Save()
-        Else
-            Dim loWave As WaveAbstract = DirectCast(Me.glBanks.ContextMenuItem, DWGSWaveForm).Source
-            Library.GetLib.Add(loWave)
-            loWave.Save()
-        End If
+        DirectCast(Me.MdiParent, frmMDIMain).AddToLibrary(Me.glBanks.ContextMenuItem)
     End Sub
 
     Private Sub tmsSelectWaveform_Click(sender As Object, e As EventArgs) Handles tsmSelectWaveform.Click
