@@ -128,7 +128,7 @@ Public Class BrowseLabel
         Me.mbtnBrowse.Width = Me.mbtnBrowse.MinimumSize.Width
         Me.mbtnBrowse.Left = Me.ClientRectangle.Width - Me.mbtnBrowse.Width
         Dim TextRect As Rectangle = e.ContentRectangle
-        TextRect.Width = Me.mbtnBrowse.Left
+        TextRect.Width = Me.mbtnBrowse.Left - TextRect.Left
         e.ContentRectangle = TextRect
     End Sub
 

@@ -152,9 +152,12 @@ Public Class CheatSheetFormat
                 ' frame line. This matches the icon size of CellWidth - 4.
                 CellRectangle.Inflate(-2, -2)
                 If WaveForm IsNot Nothing Then
-                    Dim Image As Bitmap = WaveForm.GetIcon(CellWidth - 4, CellHeight - 4, New SolidBrush(WaveColor))
+                    Dim WaveBrush As New SolidBrush(WaveColor)
+                    Dim Image As Bitmap = WaveForm.GetIcon(CellWidth - 4, CellHeight - 4, WaveBrush)
                     Dim Text As String = getWaveNumber(Banks, iRow, iColumn) & ": " & WaveForm.Name
                     g.DrawImage(Image, CellRectangle)
+                    Image.Dispose()
+                    WaveBrush.Dispose()
                     ' The caption is measured against the cell width, and its background gets 1 px
                     ' extra to cover rounding.
                     Dim TextSize As SizeF = g.MeasureString(Text, WaveFont, CellRectangle.Width, StringFormatWave)
@@ -168,6 +171,9 @@ Public Class CheatSheetFormat
         Next
 
         g.Dispose()
+        For Each oTool As IDisposable In New IDisposable() {StringFormatBank, StringFormatWave, FontBrushBank, FontBrushNumber, TextBrush, LinePen, LineBrush}
+            oTool.Dispose()
+        Next
         Return bmpTarget
     End Function
 

@@ -96,7 +96,7 @@ Public Class CollectionWave
                 If After IsNot Nothing Then sAfter = After.GUID.ToString()
                 ' Collection.Add throws on a duplicate GUID, when both Before and After are given,
                 ' or when either one is not in the collection. The Catch then skips the handlers
-                ' and the event, but True is still returned.
+                ' and the event, and returns False.
                 mcolData.Add(Item, Item.GUID.ToString(), sBefore, sAfter)
 
                 ' Handlers are attached only after a successful insert, so each successful Add
@@ -108,6 +108,7 @@ Public Class CollectionWave
                         IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemAdded))
 
             Catch ex As Exception
+                Return False
             End Try
 
             Return True
@@ -165,7 +166,11 @@ Public Class CollectionWave
     ''' </summary>
     Public Sub Clear()
         ' The event carries Nothing as its item, so listeners must allow a null item for
-        ' ListCleared.
+        ' ListCleared. The waves' handlers are detached first.
+        For Each Item As WaveAbstract In mcolData
+            RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
+            RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
+        Next
         mcolData.Clear()
         RaiseEvent GroupItemsChanged(Me,
          New IGroup.GroupItemChangedEventArgs(Nothing,
@@ -198,6 +203,8 @@ Public Class CollectionWave
             Dim Item As WaveAbstract = Me(wave.GUID)
             If Item IsNot Nothing Then
                 mcolData.Remove(wave.GUID.ToString())
+                RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
+                RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
                 RaiseEvent GroupItemsChanged(Me,
                     New IGroup.GroupItemChangedEventArgs(Item,
                         IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemRemoved))
@@ -218,6 +225,8 @@ Public Class CollectionWave
         ' The wave is read before removing, since the index no longer refers to it afterwards. An
         ' invalid index throws before any event.
         mcolData.Remove(Index)
+        RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
+        RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
         RaiseEvent GroupItemsChanged(Me,
             New IGroup.GroupItemChangedEventArgs(Item,
                  IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemRemoved))

@@ -16,7 +16,9 @@ Public Class CursorHelper
         g.DrawImage(image, 0, 0, Width, Height)
         bmp.SetPixel(HotSpotX, HotSpotY, Color.Yellow)
         g.Dispose()
-        Return CreateCursor(bmp, HotSpotX, HotSpotY)
+        ' The cursor is read from a copy of the pixels, so the bitmap can go.
+        CreateCursor = CreateCursor(bmp, HotSpotX, HotSpotY)
+        bmp.Dispose()
     End Function
 
     ''' <summary>Creates a Cursor out of a bitmap</summary>
@@ -63,7 +65,8 @@ Public Class CursorHelper
 
         g.Dispose()
         ' The cursor is drawn at the origin, so its own hotspot still applies.
-        Return CreateCursor(bmp, Cursor.HotSpot.X, Cursor.HotSpot.Y)
+        CreateCursor = CreateCursor(bmp, Cursor.HotSpot.X, Cursor.HotSpot.Y)
+        bmp.Dispose()
     End Function
 
     ''' <summary>Adds a bitmap on the bottom right of a standard cursor</summary>
@@ -88,7 +91,8 @@ Public Class CursorHelper
 
         gr.Dispose()
 
-        Return CreateCursor(tmp, cWidth + HotSpotX - 1, cHeigth + HotSpotY - 1)
+        CreateCursor = CreateCursor(tmp, cWidth + HotSpotX - 1, cHeigth + HotSpotY - 1)
+        tmp.Dispose()
     End Function
 
 End Class

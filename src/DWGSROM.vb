@@ -187,21 +187,21 @@ Public Class DWGSROM
         With Format
             For Each file In .Files
                 ' One file per export definition, named BaseName_Suffix.bin.
-                Dim fs As New System.IO.FileStream(Folder & BaseName & "_" & file.Suffix & ".bin", IO.FileMode.OpenOrCreate)
+                Using fs As New System.IO.FileStream(Folder & BaseName & "_" & file.Suffix & ".bin", IO.FileMode.Create)
 
-                Dim source As Integer = 0
-                ' Every wave takes exactly 8192 bytes, so DW6000 file 30 holds 4 × 8192 = 32768
-                ' bytes. GetBytes must supply at least blocklen bytes.
-                Dim blocklen As Integer = 8192
-                'Construct the files. We're just writing 0-0, 0-1, 0-2,0-3, 0-4, 0-5, 0-6, 0-7, 1-0 ... 2-3 in order
-                For Each Mapping In file.Mappings
-                    ' Me(bank)(wave) goes through the default Bank and Wave properties. A mapping
-                    ' outside the format's banks or slots yields Nothing here.
-                    fs.Write(Me(Mapping.Bank)(Mapping.Wave).GetBytes, 0, blocklen)
-                    source += blocklen
+                    Dim source As Integer = 0
+                    ' Every wave takes exactly 8192 bytes, so DW6000 file 30 holds 4 × 8192 = 32768
+                    ' bytes. GetBytes must supply at least blocklen bytes.
+                    Dim blocklen As Integer = 8192
+                    'Construct the files. We're just writing 0-0, 0-1, 0-2,0-3, 0-4, 0-5, 0-6, 0-7, 1-0 ... 2-3 in order
+                    For Each Mapping In file.Mappings
+                        ' Me(bank)(wave) goes through the default Bank and Wave properties. A mapping
+                        ' outside the format's banks or slots yields Nothing here.
+                        fs.Write(Me(Mapping.Bank)(Mapping.Wave).GetBytes, 0, blocklen)
+                        source += blocklen
 
-                Next
-                fs.Close()
+                    Next
+                End Using
             Next
         End With
     End Sub
@@ -209,12 +209,14 @@ Public Class DWGSROM
 #End Region
 
     Public Sub SaveWavePicture(Folder As String, BaseName As String, BankTextColor As Color, BankFont As Font, WaveColor As Color, WaveTextColor As Color, WaveFont As Font, LineColor As Color, BackColor As Color)
-        CreateWavePicture(BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, 300).Save(Folder & BaseName & ".png", Imaging.ImageFormat.Png)
+        Using oPicture As Bitmap = CreateWavePicture(BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, 300)
+            oPicture.Save(Folder & BaseName & ".png", Imaging.ImageFormat.Png)
+        End Using
 	End Sub
 
 	Public Function CreateWavePicture(BankTextColor As Color, BankFont As Font, WaveColor As Color, WaveTextColor As Color, WaveFont As Font, LineColor As Color, BackColor As Color, Optional dpi As Integer = 300) As Bitmap
 		Dim myActualCheatSheet As CheatSheetFormat = moFormat.CheatSheetFormat
-		Return myActualCheatSheet.CreateCheatSheet(moBanks, BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, 300)
+		Return myActualCheatSheet.CreateCheatSheet(moBanks, BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, dpi)
     End Function
 
 

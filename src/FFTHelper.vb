@@ -54,7 +54,7 @@ Public Class FFTHelper
         'finally scale
         'Edit 20200409: After thinking about phases, one scaled value would confuse the phases heavy
         'Thats why all values are scaled together
-        If scaleTo > 0 Then
+        If scaleTo > 0 And maxValue > 0 Then
             ' One shared factor keeps the ratios between samples and brings the largest magnitude
             ' to scaleTo. Example: a peak of 0.5 with scaleTo 1 gives a factor of 2.
             Dim factor As Single = CSng(scaleTo / maxValue)

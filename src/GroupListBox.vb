@@ -213,16 +213,14 @@ Public Class GroupListBox
             Return mbSorted
         End Get
         Set(ByVal value As Boolean)
-            ' Rebuilds the rows of expanded groups so they follow the new order.
+            ' Rebuilds the rows of every group, collapsed ones too, so they follow the new order.
             If Not value = mbSorted Then
                 mbSorted = value
 
                 ' go through the groups and re apply the items
                 For Each oGroup As IGroup In mcGroups
-                    If Me(oGroup) Then
-                        Me.RemoveItems(oGroup)
-                        Me.AddItems(oGroup)
-                    End If
+                    Me.RemoveItems(oGroup)
+                    Me.AddItems(oGroup)
                 Next
             End If
         End Set
@@ -411,9 +409,9 @@ Public Class GroupListBox
 #Region " Contextmenu "
     Protected Overrides Sub OnSelectedIndexChanging(ByVal e As CancelItemEventArgs)
         MyBase.OnSelectedIndexChanging(e)
-        ' Group headers can never become selected. This runs after the base call so the header
-        ' rule overrides it.
-        e.Cancel = mcGroups.Contains(CType(e.Item, IGroupItem))
+        ' Group headers can never become selected. This runs after the base call, and keeps a
+        ' subscriber's cancel.
+        e.Cancel = e.Cancel Or mcGroups.Contains(CType(e.Item, IGroupItem))
     End Sub
 
     Protected Overrides Sub OnContextMenuChanged(ByVal e As EventArgs)
@@ -450,6 +448,7 @@ Public Class GroupListBox
                 If smi.HasDropDownItems Then
                     AddContextMenuStripItems(smi.DropDown)
                 Else
+                    RemoveHandler smi.Click, AddressOf _ContextMenuClicked
                     AddHandler smi.Click, AddressOf _ContextMenuClicked
                 End If
             End If
@@ -461,6 +460,7 @@ Public Class GroupListBox
             If mi.IsParent Then
                 AddContextMenuItems(mi.MenuItems)
             Else
+                RemoveHandler mi.Click, AddressOf _ContextMenuClicked
                 AddHandler mi.Click, AddressOf _ContextMenuClicked
             End If
         Next
@@ -1098,6 +1098,9 @@ Public Class GroupListBox
     End Function
 
     Private Sub ClearIconCache()
+        For Each oIcon As Bitmap In mdIconCache.Values
+            oIcon.Dispose()
+        Next
         mdIconCache.Clear()
     End Sub
 

@@ -81,7 +81,7 @@ Public Class ImportFormatESQ1High : Inherits ImportFormat8BitSpecific
         SegmentInfos.Add(New SegmentInfo("FORMT3 (2)", &H3400, &H200))
         SegmentInfos.Add(New SegmentInfo("FORMT3 (3)", &H3600, &H200))
         SegmentInfos.Add(New SegmentInfo("FORMT3 (4)", &H3800, &H200))
-        SegmentInfos.Add(New SegmentInfo("FORMT3 (5)", &H5A00, &H200))
+        SegmentInfos.Add(New SegmentInfo("FORMT3 (5)", &H3A00, &H200))
         SegmentInfos.Add(New SegmentInfo("FORMT3 (6)", &H3C00, &H200))
         SegmentInfos.Add(New SegmentInfo("FORMT3 (7)", &H3E00, &H200))
         SegmentInfos.Add(New SegmentInfo("FORMT3 (8)", &H4000, &H200))

@@ -29,7 +29,7 @@ Public Class NiceHScrollbar
 
     Public Overloads ReadOnly Property MinimumSize As Size
         Get
-            Return New Size(mBtnRight.Left + mBtnRight.Width + 1, SymbolButtonSize.Height)
+            Return New Size(mBtnLeft.Width + mBtnRight.Width + 1, SymbolButtonSize.Height)
         End Get
     End Property
 

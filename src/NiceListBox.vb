@@ -36,6 +36,7 @@ Public Class NiceListBox
     Private mHotCheckBox As Integer
     Private mMouseDownCheckBox As Integer
     Private mSelectedIndex As Integer
+    Private mSelectedItem As Object
 
     Private mContentWidth As Integer
 
@@ -546,7 +547,8 @@ Public Class NiceListBox
     End Sub
     ''' <summary>
     ''' While updating, nothing is rebuilt here; EndUpdate clears the cache and resizes once.
-    ''' Removing the selected item or clearing the list drops the selection to -1.
+    ''' Removing the selected item or clearing the list drops the selection to -1. Rows added or
+    ''' removed above the selected item move its index with it.
     ''' </summary>
     Private Sub mItems_ListChanged(sender As Object, e As CallbackList(Of Object).ListChangedEventArgs) Handles mItems.ListChanged
         If mUpdating Then Exit Sub
@@ -554,10 +556,12 @@ Public Class NiceListBox
         SetContentSize()
         Refresh()
 
-        If e.Change = CallbackList(Of Object).ListChangedEventArgs.ChangeType.ItemRemoved Then
-            If e.Item.Equals(SelectedItem) Then SetSelectedIndex(-1)
+        If e.Change = CallbackList(Of Object).ListChangedEventArgs.ChangeType.ItemRemoved And Object.Equals(e.Item, mSelectedItem) Then
+            SetSelectedIndex(-1)
         ElseIf e.Change = CallbackList(Of Object).ListChangedEventArgs.ChangeType.ListCleared Then
             SetSelectedIndex(-1)
+        ElseIf mSelectedIndex > -1 Then
+            mSelectedIndex = mItems.IndexOf(mSelectedItem)
         End If
     End Sub
     ''' <summary>
@@ -770,6 +774,8 @@ Public Class NiceListBox
     ''' </summary>
     Private Sub SetHotItemCheck(index As Integer)
         If index = mHotCheckBox Then Exit Sub
+        Invalidate(GetItemRectangle(mHotCheckBox))
+        Invalidate(GetItemRectangle(mHotItem))
         mHotCheckBox = index
         mHotItem = -1
         Invalidate(GetItemRectangle(index))
@@ -822,6 +828,7 @@ Public Class NiceListBox
                 If e.Cancel = False Then
                     Dim oldselectedindex As Integer = mSelectedIndex
                     mSelectedIndex = index
+                    mSelectedItem = item
                     ' When ScrollIntoView moves the scroll bar, its ValueChanged handler repaints
                     ' the whole control. Otherwise only the old and new rows are invalidated.
                     If ScrollIntoView(mSelectedIndex) = False Then

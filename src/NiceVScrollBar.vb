@@ -39,10 +39,11 @@ Public Class NiceVScrollBar
         End Get
         Set(ByVal value As Integer)
             ' Minimum must stay strictly below Maximum. Values equal to or above Maximum are
-            ' ignored.
+            ' ignored. A Value below the new Minimum is raised to it through its setter.
             If Not value = mMinimum And value < mMaximum Then
                 mMinimum = value
                 ArrangeSlider()
+                If Me.Value < mMinimum Then Me.Value = mMinimum
             End If
         End Set
     End Property

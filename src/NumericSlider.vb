@@ -216,8 +216,9 @@ Partial Public Class NumericSlider : Inherits UserControl
         Dim state As NiceControl.ControlState = NiceControl.ControlState.Normal
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            'we are in sliding mode
+            'we are in sliding mode, which keeps the pressed look
             If miSliderOffsetX <> Integer.MinValue Then Call SetValue(GetValueFromSliderPos(e.Location.X - miSliderOffsetX))
+            state = mSliderState
         Else
             'mouse over only
             If mrctSlider.Contains(e.Location) Then state = NiceControl.ControlState.MouseOver
@@ -241,8 +242,10 @@ Partial Public Class NumericSlider : Inherits UserControl
 
             With e.Graphics
                 .FillRectangle(mbSliderBack, mrctSliderBar)
-                .FillRectangle(NiceControl.CreateBrush(NiceControl.ControlType.Button, NiceControl.ColorType.Background, mrctSlider, Enabled, mSliderState), mrctSlider)
-                .FillRectangle(New SolidBrush(txtNumber.BackColor), mrctText)
+                Using oSliderBrush As Brush = NiceControl.CreateBrush(NiceControl.ControlType.Button, NiceControl.ColorType.Background, mrctSlider, Enabled, mSliderState), oTextBrush As New SolidBrush(txtNumber.BackColor)
+                    .FillRectangle(oSliderBrush, mrctSlider)
+                    .FillRectangle(oTextBrush, mrctText)
+                End Using
             End With
         Catch ex As Exception ' had an execution engine crash
         End Try
@@ -333,6 +336,7 @@ Partial Public Class NumericSlider : Inherits UserControl
         miSliderMax = nbMore.Left - mrctText.Height - 2
 
         mrctSliderBar = New Rectangle(miSliderMin - 1, 0, nbMore.Left - miSliderMin - 1, mrctText.Height)
+        If mbSliderBack IsNot Nothing Then mbSliderBack.Dispose()
         mbSliderBack = NiceControl.CreateBrush(NiceControl.ControlType.Edit, NiceControl.ColorType.Background, mrctSliderBar, Enabled, NiceControl.ControlState.Normal)
         ' Shrinks or grows the control so its client area is exactly one text row high, keeping
         ' any border.
@@ -514,8 +518,8 @@ Partial Public Class NumericSlider : Inherits UserControl
     End Sub
     Private mSliderState As NiceControl.ControlState = NiceControl.ControlState.Normal
     Private msAllowedChars As String = "0123456789"
-    Private msDecimalSep As String = System.Globalization.CultureInfo.CurrentUICulture.NumberFormat.NumberDecimalSeparator
-    Private msNegativeSign As String = System.Globalization.CultureInfo.CurrentUICulture.NumberFormat.NegativeSign
+    Private msDecimalSep As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+    Private msNegativeSign As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NegativeSign
     Private Sub SetState(ByVal Value As NiceControl.ControlState)
         Dim State As NiceControl.ControlState = NiceControl.ControlState.Normal
         If ContainsFocus Then State = NiceControl.ControlState.Focus

@@ -157,6 +157,7 @@ Public Class PianoRoll
                 picKeys.Left = (Me.ClientRectangle.Width - picKeys.Width) \ 2
             Else
                 HScrollBar.Enabled = True
+                picKeys.Left = -HScrollBar.Value
             End If
             picKeys.Refresh()
         End If

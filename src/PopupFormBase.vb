@@ -76,9 +76,9 @@ Public Class PopupFormBase
         Me.onInitPopup()
 
 
-        ' Flips above the host when there is no room below. Example: screen height 1080, host at Y
+        ' Flips above the host when there is no room below. Example: screen bottom 1080, host at Y
         ' 900 with height 25, popup height 200: 200 + 900 + 25 = 1125 > 1080, so Top = 700.
-        If Me.Height + PopupStart.Y + Me.mParent.Height > Screen.FromControl(Me.mParent).Bounds.Height Then
+        If Me.Height + PopupStart.Y + Me.mParent.Height > Screen.FromControl(Me.mParent).Bounds.Bottom Then
             Me.Top = PopupStart.Y - Me.Height
         Else
             Me.Top = PopupStart.Y + Me.mParent.Height
@@ -137,13 +137,19 @@ Public Class PopupFormBase
         End If
     End Sub
 
-    Private Sub mParent_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mParent.ParentChanged
+    ''' <summary>
+    ''' A host inside a container that is not yet on a form finds the form once its window exists.
+    ''' </summary>
+    Private Sub mParent_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mParent.ParentChanged, mParent.HandleCreated
         If Me.mParent.Parent IsNot Nothing Then AddHandlers()
     End Sub
 
     Private Sub AddHandlers()
+        ' Each handler is removed first, so a host that changes container is hooked once.
+        RemoveHandler mPopupButton.Click, AddressOf mPopupButton_onClick
         AddHandler mPopupButton.Click, AddressOf mPopupButton_onClick
         Dim Form As Form = mParent.FindForm()
+        If Form IsNot Nothing Then RemoveHandler Form.Deactivate, AddressOf Me._CloseEvents
         If Form IsNot Nothing Then AddHandler Form.Deactivate, AddressOf Me._CloseEvents
     End Sub
 

@@ -133,7 +133,7 @@ Public Class NiceScrollLabel
       End If
       ' The 1 px added to each side keeps the rounded rectangle from being smaller than the
       ' measured text, which would clip the last line.
-      mTextRect = New Rectangle(0, 0, CInt(TextSize.Width + 1), CInt(TextSize.Height + 1))
+      mTextRect = New Rectangle(0, -mVScroll.Value, CInt(TextSize.Width + 1), CInt(TextSize.Height + 1))
       Graphics.Dispose()
     End If
   End Sub
@@ -420,9 +420,9 @@ Public Class NiceScrollableControl
     If NewHeight < ClientRectangle.Height Then
       NewHeight = ClientRectangle.Height
     End If
-    ' The bars are only reset when the size actually changes, so moving a child inside the same
-    ' bounds keeps the scroll position.
-    If (NewWidth <> mContainer.Width) Or (NewHeight <> mContainer.Height) Then
+    ' The bars are only reset when the content or the view size actually changes, so moving a
+    ' child inside the same bounds keeps the scroll position.
+    If (NewWidth <> mContainer.Width) Or (NewHeight <> mContainer.Height) Or (mHScroll.LargeChange <> ClientRectangle.Width) Or (mVScroll.LargeChange <> ClientRectangle.Height) Then
       mContainer.Width = NewWidth
       mContainer.Height = NewHeight
       mHScroll.Maximum = mContainer.Width - ClientRectangle.Width
@@ -648,8 +648,11 @@ Public Class NiceTextBox
   End Sub
 
   Protected Overrides Sub DestroyHandle()
-    mText.Dispose()
-    mText = Nothing
+    ' A handle that is only being recreated keeps its inner box.
+    If Not RecreatingHandle Then
+      mText.Dispose()
+      mText = Nothing
+    End If
     MyBase.DestroyHandle()
   End Sub
 

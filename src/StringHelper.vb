@@ -38,9 +38,10 @@ Public Class StringHelper
     Public Shared Function GUIDFromString(ByVal data As String) As Guid
         ' The result depends only on the input, so the same string always maps to the same Guid.
         ' It hashes the UTF-16 bytes with SHA-1.
-        Dim md5 As New SHA1CryptoServiceProvider()
         Dim res As Byte() = Text.Encoding.Unicode.GetBytes(data)
-        res = md5.ComputeHash(res)
+        Using md5 As New SHA1CryptoServiceProvider()
+            res = md5.ComputeHash(res)
+        End Using
         ' The Guid constructor needs exactly 16 bytes, so the first 16 of the 20 hash bytes are
         ' kept.
         ReDim Preserve res(15)

@@ -23,7 +23,7 @@ Implements IGroupItem
 
         If (node.Name = "wave") Then
             Dim GroupClass As Type = Type.GetType(node.Attributes.GetNamedItem("class").Value)
-            If GroupClass IsNot Nothing AndAlso Not GetType(WaveAbstract).IsAssignableFrom(GroupClass) Then
+            If GroupClass Is Nothing OrElse Not GetType(WaveAbstract).IsAssignableFrom(GroupClass) Then
                 Return Nothing
             End If
             Try
@@ -130,7 +130,7 @@ Implements IGroupItem
     Protected Sub SetSampleAt(Position As Integer, Sample As Single)
 
         'normalize position
-        If Position < 0 Then Position = miSize - 1 + Position '-0 = last sample
+        If Position < 0 Then Position = miSize + Position Mod miSize '-1 = last sample, as when reading
         If Sample = Double.PositiveInfinity Then Sample = 1
         If Sample = Double.NegativeInfinity Then Sample = -1
         If Single.IsNaN(Sample) Then Sample = 0
@@ -200,6 +200,8 @@ Implements IGroupItem
             stringformat.Trimming = StringTrimming.EllipsisCharacter
 
             g.DrawString(Name, Font, Brush, rect, stringformat)
+            Brush.Dispose()
+            stringformat.Dispose()
         End If
 
     End Sub

@@ -184,6 +184,7 @@ Public Class WaveDisplay
                                           My.Settings.WaveEditBackLight,
                                           My.Settings.WaveEditBackDark)
         e.Graphics.FillRectangle(BrushBackGround, RectBackGround)
+        BrushBackGround.Dispose()
 
 
         If (miSelectionEnd > miSelectionStart And
@@ -199,6 +200,7 @@ Public Class WaveDisplay
                                                   My.Settings.WaveSelectionBackLight,
                                                   My.Settings.WaveSelectionBackDark)
                 e.Graphics.FillRectangle(BrushSelBackGround, RectSelection)
+                BrushSelBackGround.Dispose()
             End If
         End If
 
@@ -231,6 +233,8 @@ Public Class WaveDisplay
                 Dim ObjMax As Pen = New Pen(objSelBrush)
                 If Not lSelectionMax = 0 Then _
                     e.Graphics.DrawLine(ObjMax, x, c0, x, c0 - lSelectionMax)
+                ObjMax.Dispose()
+                objSelBrush.Dispose()
 
                 ' Inside the selection, the primary and secondary waves are not drawn for that
                 ' column.
@@ -256,6 +260,8 @@ Public Class WaveDisplay
                 ' A zero-height column is not drawn.
                 If Not lMax = 0 Then _
                     e.Graphics.DrawLine(ObjMax, x, c0, x, c0 - lMax)
+                ObjMax.Dispose()
+                objBrush.Dispose()
             End If
 
             If Not moSecondaryWave Is Nothing Then
@@ -273,11 +279,14 @@ Public Class WaveDisplay
 
                 If Not lMax2 = 0 Then _
                     e.Graphics.DrawLine(ObjMax2, x, c0, x, c0 - lMax2)
+                ObjMax2.Dispose()
+                objBrush2.Dispose()
             End If
         Next
 
-        e.Graphics.DrawLine(New Pen(My.Settings.WaveCenterLine),
-                            e.ClipRectangle.X, c0, e.ClipRectangle.Right, c0)
+        Using CenterPen As New Pen(My.Settings.WaveCenterLine)
+            e.Graphics.DrawLine(CenterPen, e.ClipRectangle.X, c0, e.ClipRectangle.Right, c0)
+        End Using
     End Sub
 #End Region
 

@@ -15,7 +15,7 @@ Public Class WaveEditHistory
         moWave = Wave
         ' The baseline restored when the first recorded action is undone.
         msInitialState = Wave.Samples
-        miUndoIndex = 0
+        miUndoIndex = -1
     End Sub
 
     Public ReadOnly Property Wave() As WaveSample

@@ -36,6 +36,8 @@ Public Class WaveFormEdit
             Return moWave
         End Get
         Set(ByVal value As WaveAbstract)
+            ' Back to the arrow, so no tool keeps editing the previous wave.
+            rbArrow.Checked = True
             moWave = value
             ' Must run after moWave is set, because EnableEdit builds the new undo history from
             ' moWave.

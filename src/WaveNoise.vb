@@ -72,7 +72,8 @@ Public Class WaveNoise
         Next
 
         ' White (0) keeps the raw noise. Pink and Brown scale the real part of each bin down
-        ' linearly, reaching 0 at iRange. With Size 256, iRange is 170 for Pink and 128 for Brown.
+        ' linearly, reaching 0 at iRange and staying 0 above it. With Size 256, iRange is 170 for
+        ' Pink and 128 for Brown.
         If CInt(Flavour) Then
             Dim cSpectrum() As NAudio.Dsp.Complex = FFTHelper.NAudioFFT(afNoise)
             Dim iRange As Integer = Size
@@ -84,7 +85,7 @@ Public Class WaveNoise
             End Select
 
             For iSampleIndex = 0 To Size - 1
-                Dim nMultiplier As Single = 1 - (CSng(iSampleIndex) / iRange)
+                Dim nMultiplier As Single = Math.Max(0, 1 - (CSng(iSampleIndex) / iRange))
                 cSpectrum(iSampleIndex).X = cSpectrum(iSampleIndex).X * nMultiplier
             Next
 

@@ -53,8 +53,9 @@ Public Class WaveNoiseProperties
     End Property
 
     Private Sub txtSeed_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSeed.KeyPress
-        ' Keys other than digits are dropped. Pasted text is filtered again in TextChanged.
-        If Not msAllowedChars.Contains(e.KeyChar) Then
+        ' Keys other than digits and control keys such as Backspace are dropped. Pasted text is
+        ' filtered again in TextChanged.
+        If Not (msAllowedChars.Contains(e.KeyChar) Or Char.IsControl(e.KeyChar)) Then
             e.Handled = True
         End If
     End Sub

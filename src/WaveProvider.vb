@@ -66,7 +66,8 @@ Imports System.Threading
             If Value = 0 Then
                 mtmrRelease.Enabled = True
             Else
-                setFrequency()
+                ' Without a wave the frequency is set when one is assigned.
+                If moWave IsNot Nothing Then setFrequency()
                 mtmrRelease.Enabled = False
                 msVolume = 0.9F
             End If
@@ -90,15 +91,18 @@ Imports System.Threading
             ' The next note starts at the beginning of the wave.
             msLastPos = 0.0F
         Else
+            ' One set of samples for the whole buffer, wrapped at its own length, so a wave of
+            ' another size assigned meanwhile is only read from the next buffer on.
+            Dim sSamples() As Single = msSamples
             For i As Integer = 0 To sampleCount - 1
                 msLastPos += msStep
-                If msLastPos >= moWave.Size Then
-                    msLastPos -= moWave.Size
+                If msLastPos >= sSamples.Length Then
+                    msLastPos -= sSamples.Length
                     If mbNoteNumber = 0 And msVolume > 0.0F Then msVolume = CSng(msVolume - 0.02)
                 End If
                 ' Mod catches CInt rounding up to Size: 255.6 with Size 256 reads index 0.
-                Dim iPos As Integer = CInt(msLastPos) Mod moWave.Size
-                buffer(i) = msSamples(iPos) * msVolume
+                Dim iPos As Integer = CInt(msLastPos) Mod sSamples.Length
+                buffer(i) = sSamples(iPos) * msVolume
             Next
         End If
         Thread.EndCriticalRegion()

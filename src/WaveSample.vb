@@ -153,14 +153,17 @@ Public Class WaveSample
     ''' files come out interleaved. The file name without extension becomes the wave's name.
     ''' </summary>
     Public Sub SetSource(FilePath As String)
-        Dim reader = New NAudio.Wave.WaveFileReader(FilePath)
-        Dim NewSamples(reader.SampleCount - 1) As Single
-        Dim buffer() As Single, iCount As Integer
-        While reader.Position < reader.Length
-            buffer = reader.ReadNextSampleFrame()
-            Array.Copy(buffer, 0, NewSamples, iCount, buffer.Length)
-            iCount += buffer.Length
-        End While
+        Dim NewSamples() As Single
+        Using reader = New NAudio.Wave.WaveFileReader(FilePath)
+            ' SampleCount counts frames, and a frame holds one value per channel.
+            ReDim NewSamples(reader.SampleCount * reader.WaveFormat.Channels - 1)
+            Dim buffer() As Single, iCount As Integer
+            While reader.Position < reader.Length
+                buffer = reader.ReadNextSampleFrame()
+                Array.Copy(buffer, 0, NewSamples, iCount, buffer.Length)
+                iCount += buffer.Length
+            End While
+        End Using
 
         msName = IO.Path.GetFileNameWithoutExtension(FilePath)
         SetSource(NewSamples)
@@ -184,7 +187,7 @@ Public Class WaveSample
         Else
             Dim thqTemp As WaveSample = New WaveSample("temp", Samples, Samples.Length)
             For iSampleIndex As Integer = 0 To Size - 1
-                SetSampleAt(iSampleIndex, thqTemp(CSng(iSampleIndex / Size - 1)))
+                SetSampleAt(iSampleIndex, thqTemp(CSng(iSampleIndex / Size)))
             Next
         End If
 
@@ -225,7 +228,7 @@ Public Class WaveSample
         Dim nSampleScale As Single = Size / Samples.Length
 
         For iSampleIndex = 0 To Size - 1
-            Dim iLowerArrayIndex As Integer = iSampleIndex / nSampleScale
+            Dim iLowerArrayIndex As Integer = Int(iSampleIndex / nSampleScale)
             Dim iUpperArrayIndex As Integer
 
             Dim nLowerSample As Single = Samples(iLowerArrayIndex) / Integer.MaxValue

@@ -246,10 +246,10 @@ Public Class WaveTransform
                 ' Multiplying plays the source that many times within the length: with 2
                 ' repetitions and 128 samples, dx 64 becomes 128 and wraps to 0.
                 iSampleCounter = iSampleCounter * miRepetitions
-                ' A 90° phase on 128 samples shifts by 32: dx 0 becomes -32, then 96.
-                If iSampleCounter < 0 Then iSampleCounter += iLengthSamples
                 ' Handle wrapping to the beginning due to repetitions 
                 iSampleCounter = iSampleCounter Mod iLengthSamples
+                ' A 90° phase on 128 samples shifts by 32: dx 0 becomes -32, then 96.
+                If iSampleCounter < 0 Then iSampleCounter += iLengthSamples
 
                 ' Map the position onto the source wave, split at the center point
                 Dim dbTmpPos#

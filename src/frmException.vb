@@ -12,8 +12,8 @@ Public Class frmException
     End Sub
 
     Private Sub btnCopy_Click(sender As Object, e As EventArgs) Handles btnCopy.Click
-        ' The text always holds at least vbCrLf, so SetText is never given an empty string.
-        Clipboard.SetText(txtException.Text)
+        ' SetText throws on an empty string, which the user leaves by clearing the text.
+        If txtException.Text.Length > 0 Then Clipboard.SetText(txtException.Text)
     End Sub
 
 

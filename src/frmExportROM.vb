@@ -22,7 +22,7 @@ Public Class frmExportROM
         If msExportName.Length = 0 Then msExportName = moWaveROM.Format.Name
         ' Removes the characters Windows forbids in file names; the same cleaned name goes to both
         ' Export and SaveWavePicture. For example "Set A/B" becomes "Set AB".
-        msExportName = msExportName.Replace("|", "").Replace("/", "").Replace("?", "").Replace("\", "").Replace("<", "").Replace(">", "").Replace(":", "").Replace("""", "")
+        msExportName = msExportName.Replace("|", "").Replace("/", "").Replace("?", "").Replace("\", "").Replace("<", "").Replace(">", "").Replace(":", "").Replace("""", "").Replace("*", "")
         lblFiles.Text = ""
         For Each exportfile In moWaveROM.Format.Files
             lblFiles.Text &= msExportName & "_" & exportfile.Suffix & ".bin" & vbNewLine

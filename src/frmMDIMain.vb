@@ -453,7 +453,7 @@ Public Class frmMDIMain
             If Me.glLibrary.SelectedItem Is Nothing Then
                 Me.ActiveWave = Nothing
             Else
-                Me.ActiveWave = DirectCast(Me.glLibrary.SelectedItem, WaveAbstract)
+                Me.ActiveWave = TryCast(Me.glLibrary.SelectedItem, WaveAbstract)
             End If
 
         End If

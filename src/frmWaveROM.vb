@@ -218,6 +218,14 @@ Public Class frmWaveROM
         End If
     End Sub
 
+    Private Sub frmWaveROM_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The ROM outlives its editor, so its banks stop reporting to the closed form.
+        For piIndex As Integer = 0 To Me.moWaveROM.Format.BankCount - 1
+            RemoveHandler Me.moWaveROM(piIndex).ItemChanged, AddressOf _BankChanged
+            RemoveHandler Me.moWaveROM(piIndex).GroupItemsChanged, AddressOf _BankChanged
+        Next
+    End Sub
+
 #Region "Context Menu"
     Private Sub cmsBank_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmsBank.Opening
         If Me.glBanks.ContextMenuItem Is Nothing Then
@@ -293,6 +301,7 @@ Public Class frmWaveROM
                 RaiseEvent ActiveWaveChanged(Me, New IWaveContainerForm.ActiveWaveChangedEventArgs(Me.moSelectedWave))
             End If
         End If
+        loForm.Dispose()
     End Sub
 #End Region
 
