@@ -13,7 +13,7 @@ Public Class ExportTests
                      Dim oEditor As frmWaveROM = oMain.MdiChildren.OfType(Of frmWaveROM).Last
                      Dim oSine As WaveAbstract = JALVANO.Library.GetLib.First.Cast(Of WaveAbstract).First(Function(w) w.Name = "Sine")
                      DropOn(oEditor.glBanks, oSine, oEditor.WaveROM(0))
-                     oEditor.txtWaveROMName.Text = "Lead/Set"
+                     oEditor.txtWaveROMName.Text = "Lead/Set*"
                      oEditor.btnSave.PerformClick()
                      oEditor.btnExport.PerformClick()
                      Dim oExport As frmExportROM = Application.OpenForms.OfType(Of frmExportROM).Single

@@ -43,11 +43,44 @@ Public Class GroupListTests
                      Assert.Same(oTwo, oRenamed)
                      Assert.Equal("Deux", oTwo.Name)
 
+                     ' Sorting reorders the rows of collapsed groups too.
+                     Dim oBeta As New WaveSample("Beta", {0.4F})
+                     oFirst.Add(oBeta)
+                     Assert.False(oList(oFirst))
+                     oList.Sorted = True
+                     Assert.Equal({"First", "Beta", "One", "Three", "Second", "Deux"}, oList.Items.Cast(Of IGroupItem).Select(Function(i) i.Name))
+
+                     ' The selection stays on its item when a row above it goes.
+                     oList.SelectedItem = oOne
+                     oFirst.Remove(oBeta)
+                     Assert.Same(oOne, oList.SelectedItem)
                      oFirst.Remove(oOne)
                      Assert.DoesNotContain(oOne, oList.Items.Cast(Of Object))
+
+                     ' A subscriber can cancel a selection.
+                     AddHandler oList.SelectedIndexChanging, Sub(s, e) e.Cancel = True
+                     oList.SelectedItem = oTwo
+                     Assert.NotSame(oTwo, oList.SelectedItem)
                      oList.Groups.Clear()
                      Assert.Empty(oList.Items.Cast(Of Object))
                  End Using
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WavesLeftOutOfACollectionNoLongerReportToIt()
+        Dim oWaves As New CollectionWave("Waves")
+        Dim iChanges As Integer = 0
+        AddHandler oWaves.GroupItemsChanged, Sub(s, e) iChanges += 1
+        Dim oRemoved As New WaveSample("Removed", {0.1F})
+        Dim oCleared As New WaveSample("Cleared", {0.2F})
+        oWaves.Add(oRemoved)
+        oWaves.Add(oCleared)
+        oWaves.Remove(oRemoved)
+        oWaves.Clear()
+        iChanges = 0
+        oRemoved.Name = "Renamed"
+        oCleared.Name = "Renamed too"
+        Assert.Equal(0, iChanges)
     End Sub
 End Class

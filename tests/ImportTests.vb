@@ -12,7 +12,7 @@ Public Class ImportTests
     Private Shared Function RomDump() As Byte()
         Dim abData(32767) As Byte
         For i As Integer = 0 To abData.Length - 1
-            abData(i) = CByte((i * 7) And 255)
+            abData(i) = CByte((i * 7 + i \ 256) And 255)
         Next
         Return abData
     End Function
@@ -48,7 +48,12 @@ Public Class ImportTests
                          oImport.cbFileFormat.SelectedItem = oFormat
                          Assert.Equal(oCounts(oFormat.Name), oGroup.Count)
                          Assert.Equal(oFormat.VariableSize, oImport.cbSampleCount.Enabled)
-                         If oFormat.Name = "Ensoniq ESQ1 High" Then Assert.Equal("rom BELL (5)", oGroup(7).Name)
+                         If oFormat.Name = "Ensoniq ESQ1 High" Then
+                             Assert.Equal("rom BELL (5)", oGroup(7).Name)
+                             ' FORMT3 (5) is the formant block that FORMT1 (3) also reads.
+                             Dim oWaves As WaveAbstract() = oGroup.Cast(Of WaveAbstract).ToArray
+                             Assert.Equal(oWaves.First(Function(w) w.Name = "rom FORMT1 (3)").Samples, oWaves.First(Function(w) w.Name = "rom FORMT3 (5)").Samples)
+                         End If
                      Next
 
                      ' The generic formats cut the file by the sample count.
@@ -113,6 +118,18 @@ Public Class ImportTests
         Assert.Equal("tone", oWave.Name)
         Assert.Equal(0.5F, oWave.Samples.Max, 2)
         Assert.Equal(0.0F, oWave(0), 3)
+
+        ' A stereo file is read with both its channels.
+        Dim sStereo As String = TempFile("stereo.wav", {})
+        Using oWriter As New NAudio.Wave.WaveFileWriter(sStereo, New NAudio.Wave.WaveFormat(44100, 16, 2))
+            For i As Integer = 0 To 255
+                oWriter.WriteSample(0.5F)
+                oWriter.WriteSample(-0.5F)
+            Next
+        End Using
+        Assert.True(oFormat.Read(sStereo, 512))
+        Assert.Equal(0.5F, oFormat.Waveforms(1).Samples.Max, 2)
+        Assert.Equal(-0.5F, oFormat.Waveforms(1).Samples.Min, 2)
     End Sub
 
     <Fact>

@@ -42,12 +42,16 @@ Public Class LibraryTests
                  Try
                      Dim oNoise As WaveAbstract = JALVANO.Library.GetLib.First(Function(c) c.ContentType Is GetType(WaveNoise)).Item(1)
                      Assert.True(File.Exists(FileOf(oNoise)))
+                     oMain.glLibrary.SelectedItem = oNoise
                      OpenContextMenu(oMain.glLibrary, oNoise)
                      Assert.True(oMain.tsiRemove.Enabled)
                      oMain.tsiRemove.PerformClick()
                      Assert.False(JALVANO.Library.GetLib.Contains(oNoise))
                      Assert.False(File.Exists(FileOf(oNoise)))
                      Assert.DoesNotContain(oNoise, oMain.glLibrary.Items.Cast(Of Object))
+                     ' The removed wave was selected: nothing is selected or shown after it.
+                     Assert.Null(oMain.glLibrary.SelectedItem)
+                     Assert.Null(oMain.WaveDisplay.Wave)
 
                      ' The basic waves cannot be removed, and their files are there for Reset.
                      Dim oSine As WaveAbstract = JALVANO.Library.GetLib.First.Cast(Of WaveAbstract).First(Function(w) w.Name = "Sine")
@@ -66,10 +70,15 @@ Public Class LibraryTests
                  File.WriteAllText(JALVANO.Library.WaveFormPath & "broken.xml", "<wave class=")
                  File.WriteAllText(JALVANO.Library.WaveBankPath & "broken.xml", "no xml")
                  File.WriteAllText(JALVANO.Library.WaveROMPath & "broken.xml", "<dwgsrom format=""none""/>")
+                 ' A bank slot whose wave names an unknown class is loaded as an empty slot.
+                 File.WriteAllText(JALVANO.Library.WaveBankPath & "unknown.xml", "<dwgsbank name=""Odd"" size=""1""><wave class=""JALVANO.NoSuchWave""/></dwgsbank>")
                  Try
                      RestartLibrary()
                      Assert.Equal(3, JALVANO.Library.GetLib.First.Count)
+                     Dim oOdd As DWGSBank = JALVANO.Library.GetLib.WaveBanks.Cast(Of DWGSBank).Single(Function(b) b.Name = "Odd")
+                     Assert.Same(WaveSample.EMPTY, oOdd(0).Source)
                  Finally
+                     File.Delete(JALVANO.Library.WaveBankPath & "unknown.xml")
                      File.Delete(JALVANO.Library.WaveFormPath & "broken.xml")
                      File.Delete(JALVANO.Library.WaveBankPath & "broken.xml")
                      File.Delete(JALVANO.Library.WaveROMPath & "broken.xml")

@@ -95,6 +95,22 @@ Public Class WaveEditTests
                      End Using
                      Assert.Equal(32, oWave.Samples.Distinct.Count)
                      Assert.Equal("Undo Reduce Waveform Quality", oEditor.ToolTip.GetToolTip(oView.btnUndo))
+
+                     ' A history with no action yet has nothing to undo or redo.
+                     Dim oHistory As New WaveEditHistory(oWave)
+                     Assert.False(oHistory.Redo())
+                     Assert.False(oHistory.Undo())
+
+                     ' Save Copy with the draw tool chosen: the next stroke draws into the copy.
+                     Dim oSaveAs As SplitButton = oEditor.WaveEditButtons.sbSaveAs
+                     oSaveAs.SelectedItem = oSaveAs.Items.First(Function(i) i.Text = "Save Copy")
+                     oSaveAs.Controls.OfType(Of NiceButton).First(Function(b) b.Name = "nbItem").PerformClick()
+                     Dim oCopy As WaveAbstract = oEditor.ActiveWave
+                     Assert.NotSame(oWave, oCopy)
+                     Dim afCopy As Single() = oCopy.Samples
+                     oView.rbDraw.Checked = True
+                     Drag(oPicture, New Point(10, iMiddle \ 4), New Point(60, iMiddle \ 4))
+                     Assert.NotEqual(afCopy, oCopy.Samples)
                  End Sub)
     End Sub
 End Class

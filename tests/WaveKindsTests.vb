@@ -16,6 +16,10 @@ Public Class WaveKindsTests
                      Pump(50)
                      Assert.Equal(5, DirectCast(oEditor.ActiveWave, WaveNoise).Seed)
                      Assert.Equal("5", oSeedBox.Text)
+                     ' Backspace reaches the seed box, so digits can be deleted.
+                     Dim oBackspace As New KeyPressEventArgs(ChrW(Keys.Back))
+                     Raise(oSeedBox, "OnKeyPress", oBackspace)
+                     Assert.False(oBackspace.Handled)
                      TypeInto(oEditor.WaveNoiseProperties.txtSeed, "77")
                      Assert.NotEqual(afBefore, afSeeded)
                      oEditor.WaveNoiseProperties.cbFlavour.SelectedItem = WaveNoise.NoiseFlavour.Brown
@@ -50,6 +54,17 @@ Public Class WaveKindsTests
                      Next
                      Assert.StartsWith("Square (Repeat: 2x", oEditor.ActiveWave.Name)
                      Assert.EndsWith(", Symmetric)", oEditor.ActiveWave.Name)
+
+                     ' The number text follows the regional format under another display language.
+                     Dim oLanguage As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+                     Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(If(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator = ",", "en-US", "de-DE"))
+                     Try
+                         Dim oTransformEdit As WaveTransformEdit = NewWave(oMain, "Transformation").WaveTransformEdit
+                         oTransformEdit.nsLength.Value = 0.5
+                         Assert.Equal(0.5, Double.Parse(oTransformEdit.nsLength.txtNumber.Text), 3)
+                     Finally
+                         Threading.Thread.CurrentThread.CurrentUICulture = oLanguage
+                     End Try
                  End Sub)
     End Sub
 
@@ -61,6 +76,14 @@ Public Class WaveKindsTests
             Assert.Equal(oTransform(i), oTransform(iHalf + i), 5)
         Next
         Assert.Equal(1.1F, oTransform.Samples.Max, 2)
+    End Sub
+
+    <Fact>
+    Public Sub PhaseOfWholeRepetitionsLeavesTheWaveAsItWas()
+        ' 180 degrees over 4 repetitions shifts by two whole periods, also with an off-centre middle.
+        Dim oShifted As New WaveTransform With {.Repetitions = 4, .Center = 0.3, .Phase = 180}
+        Dim oPlain As New WaveTransform With {.Repetitions = 4, .Center = 0.3}
+        Assert.Equal(oPlain.Samples, oShifted.Samples)
     End Sub
 
     <Fact>
