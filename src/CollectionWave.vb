@@ -168,8 +168,7 @@ Public Class CollectionWave
         ' The event carries Nothing as its item, so listeners must allow a null item for
         ' ListCleared. The waves' handlers are detached first.
         For Each Item As WaveAbstract In mcolData
-            RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
-            RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
+            Unhook(Item)
         Next
         mcolData.Clear()
         RaiseEvent GroupItemsChanged(Me,
@@ -203,8 +202,7 @@ Public Class CollectionWave
             Dim Item As WaveAbstract = Me(wave.GUID)
             If Item IsNot Nothing Then
                 mcolData.Remove(wave.GUID.ToString())
-                RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
-                RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
+                Unhook(Item)
                 RaiseEvent GroupItemsChanged(Me,
                     New IGroup.GroupItemChangedEventArgs(Item,
                         IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemRemoved))
@@ -225,8 +223,7 @@ Public Class CollectionWave
         ' The wave is read before removing, since the index no longer refers to it afterwards. An
         ' invalid index throws before any event.
         mcolData.Remove(Index)
-        RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
-        RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
+        Unhook(Item)
         RaiseEvent GroupItemsChanged(Me,
             New IGroup.GroupItemChangedEventArgs(Item,
                  IGroup.GroupItemChangedEventArgs.GroupItemChangeType.ItemRemoved))
@@ -239,6 +236,14 @@ Public Class CollectionWave
         ' Yields the stored waves in collection order.
         Return mcolData.GetEnumerator
     End Function
+
+    ''' <summary>
+    ''' Detaches the handlers that Add attached, so a wave that has left stops reporting here.
+    ''' </summary>
+    Private Sub Unhook(Item As WaveAbstract)
+        RemoveHandler Item.CalculationComplete, AddressOf Wave_CalculationComplete
+        RemoveHandler Item.ItemChanged, AddressOf Wave_NameChanged
+    End Sub
 
     ''' <summary>
     ''' Member recalculations and item changes are both forwarded as ItemChanged with the member as

@@ -149,8 +149,10 @@ Public Class PopupFormBase
         RemoveHandler mPopupButton.Click, AddressOf mPopupButton_onClick
         AddHandler mPopupButton.Click, AddressOf mPopupButton_onClick
         Dim Form As Form = mParent.FindForm()
-        If Form IsNot Nothing Then RemoveHandler Form.Deactivate, AddressOf Me._CloseEvents
-        If Form IsNot Nothing Then AddHandler Form.Deactivate, AddressOf Me._CloseEvents
+        If Form IsNot Nothing Then
+            RemoveHandler Form.Deactivate, AddressOf Me._CloseEvents
+            AddHandler Form.Deactivate, AddressOf Me._CloseEvents
+        End If
     End Sub
 
     Private Sub PopupFormBase_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
