@@ -1,6 +1,3 @@
-Imports SysMath = System.Math
-Imports DWFloat = System.Single
-Imports DWStr = System.String
 Imports NAudio.Wave
 Public Class DWGSOctave
     ''' <summary>
@@ -18,14 +15,14 @@ Public Class DWGSOctave
         New DWGSOctave("Octave 8", 512, 2)
     }
 
-    Private msName As DWStr
+    Private msName As String
     Private miLength As Integer
     Private miHarmonics As Integer
 
     ''' <summary>
     ''' Private, so the eight entries in sAll are the only instances that can exist.
     ''' </summary>
-    Private Sub New(Name As DWStr, Length As Integer, Harmonics As Integer)
+    Private Sub New(Name As String, Length As Integer, Harmonics As Integer)
         msName = Name
         miLength = Length
         miHarmonics = Harmonics
