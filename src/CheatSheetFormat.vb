@@ -83,7 +83,6 @@ Public Class CheatSheetFormat
     Private Function getWaveNumber(Banks() As DWGSBank, Row As Integer, Column As Integer) As String
         Try
             Dim WavePos As Integer = Row * Columns + Column
-            Dim BankId As Integer = WavePos \ Banks(0).Count
             Dim WaveId As Integer = WavePos Mod Banks(0).Count
             ' Absolute numbers waves from 1 across all banks. BankAndNumber restarts at 1 in every
             ' bank.

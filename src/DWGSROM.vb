@@ -189,7 +189,6 @@ Public Class DWGSROM
                 ' One file per export definition, named BaseName_Suffix.bin.
                 Using fs As New System.IO.FileStream(Folder & BaseName & "_" & file.Suffix & ".bin", IO.FileMode.Create)
 
-                    Dim source As Integer = 0
                     ' Every wave takes exactly 8192 bytes, so DW6000 file 30 holds 4 × 8192 = 32768
                     ' bytes. GetBytes must supply at least blocklen bytes.
                     Dim blocklen As Integer = 8192
@@ -198,7 +197,6 @@ Public Class DWGSROM
                         ' Me(bank)(wave) goes through the default Bank and Wave properties. A mapping
                         ' outside the format's banks or slots yields Nothing here.
                         fs.Write(Me(Mapping.Bank)(Mapping.Wave).GetBytes, 0, blocklen)
-                        source += blocklen
 
                     Next
                 End Using
@@ -215,8 +213,7 @@ Public Class DWGSROM
 	End Sub
 
 	Public Function CreateWavePicture(BankTextColor As Color, BankFont As Font, WaveColor As Color, WaveTextColor As Color, WaveFont As Font, LineColor As Color, BackColor As Color, Optional dpi As Integer = 300) As Bitmap
-		Dim myActualCheatSheet As CheatSheetFormat = moFormat.CheatSheetFormat
-		Return myActualCheatSheet.CreateCheatSheet(moBanks, BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, dpi)
+		Return moFormat.CheatSheetFormat.CreateCheatSheet(moBanks, BankTextColor, BankFont, WaveColor, WaveTextColor, WaveFont, LineColor, BackColor, dpi)
     End Function
 
 

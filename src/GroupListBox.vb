@@ -481,9 +481,6 @@ Public Class GroupListBox
             bDrawing = True
             Dim oBrush As Brush
 
-            Dim iBack As Color
-            Dim iFore As Color
-
             Dim oBounds As Rectangle = e.Bounds
             Dim oState As ControlState = e.ItemState
             Dim oItem As IGroupItem = CType(e.Item, IGroupItem)
@@ -765,15 +762,14 @@ Public Class GroupListBox
             ' Empty groups get no arrow because they cannot be expanded.
             Return " "
         ElseIf Me(Group) Then
-            Return CStr(ChrW(54))
+            Return "6"
         Else
-            Return CStr(ChrW(52))
+            Return "4"
         End If
     End Function
 
     Private Function GetItemBackground(ByVal Item As IGroupItem, ByVal Bounds As Rectangle) As Brush
         Dim bEnabled As Boolean = True
-        Dim iIndex As Integer = Items.IndexOf(Item)
         Dim oState As ControlState = ControlState.Normal
 
         If Not Enabled Then bEnabled = False
@@ -792,7 +788,6 @@ Public Class GroupListBox
 
     Private Function GetItemForeground(ByVal Item As IGroupItem, ByVal Bounds As Rectangle) As Brush
         Dim bEnabled As Boolean = True
-        Dim iIndex As Integer = Items.IndexOf(Item)
         Dim oState As ControlState = ControlState.Normal
 
         If Not Enabled Then bEnabled = False
@@ -873,7 +868,6 @@ Public Class GroupListBox
         If mbSorted Then
             Dim i As Integer = 0
             For Each oItem As IGroupItem In Group
-                Dim s As String = oItem.Name
                 Me.InsertItem(oItem, iGroupIndex + 1, i)
                 i += 1
             Next

@@ -234,12 +234,7 @@ Partial Public Class NumericSlider : Inherits UserControl
         Call Invalidate(mrctSlider)
     End Sub
     Private Sub NumericSlider_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim ControlState As NiceControl.ControlState
         Try
-
-            If ContainsFocus Then ControlState = ControlState Or NiceControl.ControlState.Focus
-
-
             With e.Graphics
                 .FillRectangle(mbSliderBack, mrctSliderBar)
                 Using oSliderBrush As Brush = NiceControl.CreateBrush(NiceControl.ControlType.Button, NiceControl.ColorType.Background, mrctSlider, Enabled, mSliderState), oTextBrush As New SolidBrush(txtNumber.BackColor)

@@ -9,8 +9,6 @@ Public Class StringHelper
     ''' </summary>
     Public Shared Function DefaultStringFormat() As StringFormat
         If moStringFormat Is Nothing Then
-            Dim baseFormat As New StringFormat(StringFormatFlags.NoWrap)
-            baseFormat.Trimming = StringTrimming.EllipsisCharacter
             moStringFormat = New StringFormat(StringFormatFlags.NoWrap) With {.LineAlignment = StringAlignment.Center, .Trimming = StringTrimming.EllipsisCharacter, .Alignment = StringAlignment.Near}
         End If
         Return moStringFormat

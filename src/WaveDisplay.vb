@@ -204,10 +204,9 @@ Public Class WaveDisplay
             End If
         End If
 
-        Dim width, height As Integer
+        Dim width As Integer
 
         width = picWave.ClientRectangle.Width
-        height = picWave.ClientRectangle.Height
 
         'Reference point (0).
         Dim c0 As Integer = CInt(picWave.ClientRectangle.Height / 2)

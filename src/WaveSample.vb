@@ -51,7 +51,7 @@ Public Class WaveSample
         Dim iHarmonics As Integer
         ' A Harmonics value of 0 means every bin, giving SampleCount. Otherwise the count is
         ' Harmonics + 1, and the call below adds one more, so Harmonics 8 passes 10.
-        If Smoothing.Harmonics = 0 Then iHarmonics = Smoothing.SampleCount - 0 Else iHarmonics = Smoothing.Harmonics + 1
+        If Smoothing.Harmonics = 0 Then iHarmonics = Smoothing.SampleCount Else iHarmonics = Smoothing.Harmonics + 1
 
         Samples = FFTHelper.NAudioIFFT(Source, iHarmonics + 1, 1, 0)
 
