@@ -2,7 +2,7 @@ Public Class LibraryCategory
     Inherits CollectionWave
 
 #Region "Fields"
-    Private ReadOnly miIcon As Icon
+    Private ReadOnly moIcon As Icon
 
     Private _ContentType As Type
 #End Region
@@ -10,7 +10,7 @@ Public Class LibraryCategory
 #Region "Constructors"
     Public Sub New(Name As String, ContentType As Type, Icon As Icon)
         MyBase.New(Name)
-        miIcon = Icon
+        moIcon = Icon
         _ContentType = ContentType
     End Sub
 #End Region
@@ -44,6 +44,6 @@ Public Class LibraryCategory
     ''' Scales the icon given at construction to the requested size.
     ''' </summary>
     Public Function GetIcon(Width As Integer, Height As Integer, ForeColor As Color) As Bitmap
-        Return ImageHelper.StretchImage(Width, Height, miIcon)
+        Return ImageHelper.StretchImage(Width, Height, moIcon)
     End Function
 End Class

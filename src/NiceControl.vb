@@ -305,36 +305,34 @@ End Function
 Public Shared Function ModifyColor (Color As Color, Amount As Integer) As Color
 ' Each channel is shifted by Amount and clamped to 0..255, and alpha is kept. Example:
 ' (250,10,128) with +25 gives (255,35,153).
-Dim [New] As Integer = Color.R + Amount
-If [New] > 255 Then
-  [New] = 255
+Dim iChannel As Integer = Color.R + Amount
+If iChannel > 255 Then
+  iChannel = 255
 End If
-If [New] < 0 Then
-  [New] = 0
+If iChannel < 0 Then
+  iChannel = 0
 End If
-' B holds the adjusted red channel and R the adjusted blue one; they are passed in swapped
-' positions below, so the channel order of the input is preserved.
-Dim B As Integer = [New]
+Dim R As Integer = iChannel
 
-[New] = Color.G + Amount
-If [New] > 255 Then
-  [New] = 255
+iChannel = Color.G + Amount
+If iChannel > 255 Then
+  iChannel = 255
 End If
-If [New] < 0 Then
-  [New] = 0
+If iChannel < 0 Then
+  iChannel = 0
 End If
-Dim G As Integer = [New]
+Dim G As Integer = iChannel
 
-[New] = Color.B + Amount
-If [New] > 255 Then
-  [New] = 255
+iChannel = Color.B + Amount
+If iChannel > 255 Then
+  iChannel = 255
 End If
-If [New] < 0 Then
-  [New] = 0
+If iChannel < 0 Then
+  iChannel = 0
 End If
-Dim R As Integer = [New]
+Dim B As Integer = iChannel
 
-Return Color.FromArgb(Color.A, B, G, R)
+Return Color.FromArgb(Color.A, R, G, B)
 End Function
 
 #End Region

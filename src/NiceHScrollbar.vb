@@ -185,8 +185,8 @@ Public Class NiceHScrollbar
                 ' Slider width is the page's share of range plus page. With the defaults, 25 / (25
                 ' + 100) = 0.2, so a 200-pixel track gives a 40-pixel slider. Value 50 then sits
                 ' (200 - 40) * 0.5 = 80 pixels into the track.
-                Dim mDeltaX As Double = CDbl(mLargeChange) / (mLargeChange + mMaximum - mMinimum)
-                mBtnSlider.Width = ScrollWidth * mDeltaX
+                Dim proportion As Double = CDbl(mLargeChange) / (mLargeChange + mMaximum - mMinimum)
+                mBtnSlider.Width = ScrollWidth * proportion
                 mBtnSlider.Left = ScrollLeft + (ScrollWidth - mBtnSlider.Width) * ((mValue - mMinimum) / (mMaximum - mMinimum))
             End If
         End If
@@ -246,12 +246,12 @@ Public Class NiceHScrollbar
 #Region "Slider button"
 
     Private Sub NiceHScrollBar_DefaultPaint(sender As Object, e As DefaultPaintEventArgs) Handles Me.DefaultPaint
-        Dim mRect As Rectangle = New Rectangle(mBtnLeft.Width, 0, 1, ClientRectangle.Height)
+        Dim r As Rectangle = New Rectangle(mBtnLeft.Width, 0, 1, ClientRectangle.Height)
         ' The content area spans the track between the arrows, and is never narrower than 1 pixel.
         If ClientRectangle.Width > mBtnRight.Width + mBtnLeft.Width Then
-            mRect.Width = ClientRectangle.Width - (mBtnRight.Width + mBtnLeft.Width)
+            r.Width = ClientRectangle.Width - (mBtnRight.Width + mBtnLeft.Width)
         End If
-        e.ContentRectangle = mRect
+        e.ContentRectangle = r
     End Sub
 
 #Region "Slider picture box"

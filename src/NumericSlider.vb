@@ -496,13 +496,13 @@ Partial Public Class NumericSlider : Inherits UserControl
         gTemp = Graphics.FromImage(moMeasureBitmap)
         ' The text box is sized to the wider of the two bound strings plus one pixel, so any value
         ' in range fits.
-        Dim minWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MaxValue), Font).Width)
-        Dim maxWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MinValue), Font).Width)
+        Dim maxValueWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MaxValue), Font).Width)
+        Dim minValueWidth As Integer = CInt(gTemp.MeasureString(GetValueString(MinValue), Font).Width)
 
-        If minWidth > maxWidth Then
-            txtNumber.Width = minWidth + 1
+        If maxValueWidth > minValueWidth Then
+            txtNumber.Width = maxValueWidth + 1
         Else
-            txtNumber.Width = maxWidth + 1
+            txtNumber.Width = minValueWidth + 1
         End If
 
         gTemp.Dispose()

@@ -37,8 +37,8 @@ Public Class StringHelper
         ' The result depends only on the input, so the same string always maps to the same Guid.
         ' It hashes the UTF-16 bytes with SHA-1.
         Dim res As Byte() = Text.Encoding.Unicode.GetBytes(data)
-        Using md5 As New SHA1CryptoServiceProvider()
-            res = md5.ComputeHash(res)
+        Using sha1 As New SHA1CryptoServiceProvider()
+            res = sha1.ComputeHash(res)
         End Using
         ' The Guid constructor needs exactly 16 bytes, so the first 16 of the 20 hash bytes are
         ' kept.

@@ -22,16 +22,16 @@ Implements IGroupItem
         Dim Wave As WaveAbstract = Nothing
 
         If (node.Name = "wave") Then
-            Dim GroupClass As Type = Type.GetType(node.Attributes.GetNamedItem("class").Value)
-            If GroupClass Is Nothing OrElse Not GetType(WaveAbstract).IsAssignableFrom(GroupClass) Then
+            Dim WaveClass As Type = Type.GetType(node.Attributes.GetNamedItem("class").Value)
+            If WaveClass Is Nothing OrElse Not GetType(WaveAbstract).IsAssignableFrom(WaveClass) Then
                 Return Nothing
             End If
             Try
                 'try to do it using the fancy xml constructor
-                Wave = Activator.CreateInstance(GroupClass, node)
+                Wave = Activator.CreateInstance(WaveClass, node)
             Catch ex As Exception
                 'didn't work, do it the old-fashioned way
-                Wave = Activator.CreateInstance(GroupClass)
+                Wave = Activator.CreateInstance(WaveClass)
                 Wave.LoadFromXML(node)
             End Try
         End If

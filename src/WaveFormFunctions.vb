@@ -11,20 +11,20 @@ Public Class WaveFormFunctions
     Public Shared Function AdjustStart(ByVal Waveform As WaveSample) As Boolean
         Dim gafNewValue(Waveform.Size - 1) As Single
 
-        Dim miSplitPos As Integer = -1
+        Dim iSplitPos As Integer = -1
         ' Rotates the wave so it begins where it crosses from negative to positive. The Mod
         ' wraps to 0 when the last sample is the negative one.
         If Waveform(0) > 0 Then
             For t As Integer = Waveform.Size - 1 To 0 Step -1 ' Search from end for first negative position
                 If Waveform(t) < 0 Then
-                    miSplitPos = (t + 1) Mod Waveform.Size
+                    iSplitPos = (t + 1) Mod Waveform.Size
                     Exit For
                 End If
             Next
         ElseIf Waveform(0) < 0 Then
             For t As Integer = 0 To Waveform.Size - 1 ' Search from start for first positive position
                 If Waveform(t) > 0 Then
-                    miSplitPos = t
+                    iSplitPos = t
                     Exit For
                 End If
             Next
@@ -35,9 +35,9 @@ Public Class WaveFormFunctions
 
         ' Stays -1 when the wave never changes sign; the wave is then left as is while True is
         ' still returned.
-        If miSplitPos > -1 Then
+        If iSplitPos > -1 Then
             For i As Integer = 0 To Waveform.Size - 1
-                gafNewValue(i) = Waveform(i + miSplitPos)
+                gafNewValue(i) = Waveform(i + iSplitPos)
             Next
             Waveform.SetSource(gafNewValue)
         End If

@@ -185,9 +185,9 @@ Public Class WaveSample
                 SetSampleAt(iSampleIndex, Samples(iSampleIndex))
             Next
         Else
-            Dim thqTemp As WaveSample = New WaveSample("temp", Samples, Samples.Length)
+            Dim oSourceWave As WaveSample = New WaveSample("temp", Samples, Samples.Length)
             For iSampleIndex As Integer = 0 To Size - 1
-                SetSampleAt(iSampleIndex, thqTemp(CSng(iSampleIndex / Size)))
+                SetSampleAt(iSampleIndex, oSourceWave(CSng(iSampleIndex / Size)))
             Next
         End If
 
@@ -205,9 +205,9 @@ Public Class WaveSample
                 SetSampleAt(iSampleIndex, Converter.AsFloat(Samples(iSampleIndex)))
             Next
         Else
-            Dim thqTemp As WaveSample = New WaveSample("temp", Samples, Samples.Length)
+            Dim oSourceWave As WaveSample = New WaveSample("temp", Samples, Samples.Length)
             For iSampleIndex As Integer = 0 To Size - 1
-                SetSampleAt(iSampleIndex, thqTemp(CSng(iSampleIndex / Size)))
+                SetSampleAt(iSampleIndex, oSourceWave(CSng(iSampleIndex / Size)))
             Next
         End If
 
@@ -261,9 +261,9 @@ Public Class WaveSample
                 SetSampleAt(iSampleIndex, Converter.AsFloat(Samples(iSampleIndex)))
             Next
         Else
-            Dim thqTemp As WaveSample = New WaveSample("temp", Samples, Samples.Length)
+            Dim oSourceWave As WaveSample = New WaveSample("temp", Samples, Samples.Length)
             For iSampleIndex As Integer = 0 To Size - 1
-                SetSampleAt(iSampleIndex, thqTemp(CSng(iSampleIndex / Size)))
+                SetSampleAt(iSampleIndex, oSourceWave(CSng(iSampleIndex / Size)))
             Next
         End If
 

@@ -6,7 +6,7 @@ Public Class frmAbout
         Process.Start("https://github.com/naudio/NAudio")
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkIssues.LinkClicked
+    Private Sub lnkIssues_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkIssues.LinkClicked
         Process.Start("https://tracker.example/sample-owner/waveform-manager-app/issues/")
     End Sub
 

@@ -416,12 +416,12 @@ Public Class frmMDIMain
         Dim AlreadyEditing As Boolean = False
         For Each form As Form In Me.MdiChildren
             If TypeOf form Is frmWaveROM Then
-                Dim FAsWaveEdit As frmWaveROM = DirectCast(form, frmWaveROM)
+                Dim FAsWaveROM As frmWaveROM = DirectCast(form, frmWaveROM)
                 ' Matched by reference, so an equal but different ROM object opens a second
                 ' editor.
-                If FAsWaveEdit.WaveROM Is WaveROM Then
+                If FAsWaveROM.WaveROM Is WaveROM Then
                     AlreadyEditing = True
-                    FAsWaveEdit.Activate()
+                    FAsWaveROM.Activate()
                 End If
             End If
         Next

@@ -272,10 +272,10 @@ Public Class frmWaveROM
             Next
         End If
     End Sub
-    Private Sub tsmRename_Click(sender As Object, e As EventArgs) Handles tmsRename.Click
+    Private Sub tmsRename_Click(sender As Object, e As EventArgs) Handles tmsRename.Click
         Me.glBanks.StartEdit(Me.glBanks.ContextMenuItem)
     End Sub
-    Private Sub tsmRemove_Click(sender As Object, e As EventArgs) Handles tmsRemove.Click
+    Private Sub tmsRemove_Click(sender As Object, e As EventArgs) Handles tmsRemove.Click
         Dim loWaveForm As DWGSWaveForm = CType(Me.glBanks.ContextMenuItem, DWGSWaveForm)
         loWaveForm.Source = WaveSample.EMPTY
     End Sub
@@ -284,7 +284,7 @@ Public Class frmWaveROM
         DirectCast(Me.MdiParent, frmMDIMain).AddToLibrary(Me.glBanks.ContextMenuItem)
     End Sub
 
-    Private Sub tmsSelectWaveform_Click(sender As Object, e As EventArgs) Handles tsmSelectWaveform.Click
+    Private Sub tsmSelectWaveform_Click(sender As Object, e As EventArgs) Handles tsmSelectWaveform.Click
         'Do nothing if banks are selected, it is a generic call.
         If TypeOf Me.glBanks.ContextMenuItem Is DWGSWaveForm Then SelectWaveform(DirectCast(Me.glBanks.ContextMenuItem, DWGSWaveForm))
     End Sub
