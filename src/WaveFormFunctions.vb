@@ -88,13 +88,13 @@ Public Class WaveFormFunctions
 
             ' The block width within the 2048 samples the loops assume; for example, 2048 \ 32
             ' = 64 samples per block.
-            Dim iFinalSampleCount As Integer = 2048 \ iSampleCount
+            Dim iFinalSampleCount As Integer = WaveAbstract.DEFAULT_SIZE \ iSampleCount
             Dim afData() As Single = Waveform.Samples
             Dim fAverage As Single
 
             ' Every block is replaced by its mean, leaving a staircase with iSampleCount
             ' steps.
-            For x As Integer = 0 To 2047 Step iFinalSampleCount
+            For x As Integer = 0 To WaveAbstract.DEFAULT_SIZE - 1 Step iFinalSampleCount
                 fAverage = 0
                 For i As Integer = 0 To iFinalSampleCount - 1
                     fAverage += afData(x + i)
@@ -110,7 +110,7 @@ Public Class WaveFormFunctions
                 Dim iBit As Integer = 9 - dlg.cbResolution.SelectedIndex
                 Dim iSteps As Integer = CInt(2 ^ iBit)
                 Dim iA As Integer
-                For w As Integer = 0 To 2047
+                For w As Integer = 0 To WaveAbstract.DEFAULT_SIZE - 1
                     ' Maps -1..1 onto 0..iSteps, rounds, and maps back. With 256 steps, 0.3
                     ' becomes 166.4, then 166, then 0.296875.
                     iA = CInt((afData(w) + 1) / 2 * iSteps)
