@@ -340,7 +340,7 @@ Public Class GroupListBox
                 End If
 
             Case GroupCollection.GroupCollectionChangedEventArgs.GroupItemChangeType.ItemChanged
-                Me.InvalidateItem(Items.IndexOf((e.Group)))
+                Me.InvalidateItem(Items.IndexOf(e.Group))
 
             Case GroupCollection.GroupCollectionChangedEventArgs.GroupItemChangeType.ListCleared
                 Me.Items.Clear()

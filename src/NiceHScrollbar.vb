@@ -185,7 +185,7 @@ Public Class NiceHScrollbar
                 ' Slider width is the page's share of range plus page. With the defaults, 25 / (25
                 ' + 100) = 0.2, so a 200-pixel track gives a 40-pixel slider. Value 50 then sits
                 ' (200 - 40) * 0.5 = 80 pixels into the track.
-                Dim proportion As Double = CDbl(mLargeChange) / (mLargeChange + mMaximum - mMinimum)
+                Dim proportion As Double = mLargeChange / (mLargeChange + mMaximum - mMinimum)
                 mBtnSlider.Width = ScrollWidth * proportion
                 mBtnSlider.Left = ScrollLeft + (ScrollWidth - mBtnSlider.Width) * ((mValue - mMinimum) / (mMaximum - mMinimum))
             End If

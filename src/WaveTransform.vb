@@ -236,7 +236,7 @@ Public Class WaveTransform
                 If mbRepeat Then
                     ' Reads samples already written below iLengthSamples, repeating the first
                     ' segment to the end. Their DC offset is removed, since it is added below.
-                    sTmpSample = Me(CInt(dx Mod iLengthSamples)) - msDCOffset
+                    sTmpSample = Me(dx Mod iLengthSamples) - msDCOffset
                 Else
                     sTmpSample = 0.0F
                 End If
