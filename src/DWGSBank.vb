@@ -34,7 +34,6 @@ Public Class DWGSBank
         ' order. A size of 0 gives an empty array.
         ReDim moWaves(0 To miSize - 1)
 
-        iC = 0
         For Each mynode As XmlNode In node.ChildNodes
 
 
@@ -47,9 +46,8 @@ Public Class DWGSBank
             End If
 
             ' The xname attribute written by Save overrides the source wave's own name.
-            Dim _Name As String = XMLHelper.ToString(mynode, "xname", sourcewave.Name)
-            Dim _Wave As DWGSWaveForm = New DWGSWaveForm(_Name, sourcewave, Me)
-            moWaves(iC) = _Wave
+            Dim sName As String = XMLHelper.ToString(mynode, "xname", sourcewave.Name)
+            moWaves(iC) = New DWGSWaveForm(sName, sourcewave, Me)
 
             AddHandler moWaves(iC).ItemChanged, AddressOf _ItemChanged
 

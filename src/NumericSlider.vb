@@ -338,7 +338,7 @@ Partial Public Class NumericSlider : Inherits UserControl
         Height = Height - ClientRectangle.Height + mrctText.Height
     End Sub
     Private Sub SetSlider()
-        Dim xPos As Integer = miSliderMin
+        Dim xPos As Integer
         ' The bound setters keep Min < Max, so the divisor is never zero. Min -1, Max 2, Value 1
         ' gives percentage 2/3.
         Dim percentage As Double = (mdValue - mdMinValue) / (mdMaxValue - mdMinValue)

@@ -46,7 +46,7 @@ Public Class WaveSample
 
     Public Sub New(Source() As NAudio.Dsp.Complex, Smoothing As DWGSSmoothing.OctaveSettings)
         MyBase.New(Smoothing.SampleCount)
-        Dim Samples(Source.Length - 1) As Single
+        Dim Samples() As Single
 
         Dim iHarmonics As Integer
         ' A Harmonics value of 0 means every bin, giving SampleCount. Otherwise the count is
